@@ -3,7 +3,7 @@ Imports System.Collections.Generic
 Imports System.Windows.Forms
 Imports System.Drawing
 
-Friend NotInheritable Class ColorPickerCtrl
+Public NotInheritable Class ColorPickerCtrl
     Inherits UserControl
 
 #Region " Control Settings "

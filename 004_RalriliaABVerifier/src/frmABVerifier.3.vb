@@ -314,7 +314,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtLength_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtLength1.ValueChanged, txtLength2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             MyDocument.SetDocumentDirty(False)
             ' Zero drops the override and shows the plot's computed value instead. Box 1 is in
             ' inches and box 2 in centimetres, so the computed value is multiplied by 2.54 for box
@@ -341,7 +341,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtWidth_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtWidth1.ValueChanged, txtWidth2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             MyDocument.SetDocumentDirty(False)
             If e.NewValue = 0 Then
                 MyDocument.WidthOverride = False
@@ -363,7 +363,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtPerimeter_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtPerimeter1.ValueChanged, txtPerimeter2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             MyDocument.SetDocumentDirty(False)
             If e.NewValue = 0 Then
                 MyDocument.PerimeterOverride = False
@@ -386,7 +386,7 @@ Partial Friend NotInheritable Class frmABVerifier
 
 
     Private Sub txtABDistance_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtABDistance1.ValueChanged, txtABDistance2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             If sender Is txtABDistance1 Then
                 txtABDistance2.Value = e.NewValue * 2.54
             Else
@@ -427,7 +427,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtXYDistance_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtXYDistance1.ValueChanged, txtXYDistance2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             If sender Is txtXYDistance1 Then
                 txtXYDistance2.Value = e.NewValue * 2.54
             Else
@@ -444,7 +444,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtXA1_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtXA1.ValueChanged, txtXA2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             If sender Is txtXA1 Then
                 txtXA2.Value = e.NewValue * 2.54
             Else
@@ -461,7 +461,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtXB1_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtXB1.ValueChanged, txtXB2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             If sender Is txtXB1 Then
                 txtXB2.Value = e.NewValue * 2.54
             Else
@@ -478,7 +478,7 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub txtYA1_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtYA1.ValueChanged, txtYA2.ValueChanged
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.ValueEnteredByUser Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             If sender Is txtYA1 Then
                 txtYA2.Value = e.NewValue * 2.54
             Else

@@ -7,17 +7,9 @@ Partial Friend NotInheritable Class frmABVerifier
 
 #Region " Private Properties "
 
-  Private Property MainTabControl As TabControl
-  Private Property PrimarySeriesTabControl As TabControl
-  Private Property SecondarySeriesTabControl As TabControl
 
-  Private Property GridControlContextMenuStrip As ContextMenuStrip
 
-  Private Property GraphControlToolStripSeparator1 As ToolStripSeparator
-  Private Property GraphControlToolStripSeparator2 As ToolStripSeparator
 
-  Private Property MyDocument As ABDocument
-  Private Property ABGraph As ABGraphControl
 
 #End Region
 

@@ -616,7 +616,7 @@ Partial Class frmPreferences
         'cboDataPointsLabelColor
         '
         Me.cboDataPointsLabelColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboDataPointsLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.BackColor
+        Me.cboDataPointsLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboDataPointsLabelColor.Location = New System.Drawing.Point(78, 79)
         Me.cboDataPointsLabelColor.Name = "cboDataPointsLabelColor"
         Me.cboDataPointsLabelColor.Size = New System.Drawing.Size(31, 21)
@@ -668,7 +668,7 @@ Partial Class frmPreferences
         'cboHopperBreakLabelColor
         '
         Me.cboHopperBreakLabelColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboHopperBreakLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.BackColor
+        Me.cboHopperBreakLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboHopperBreakLabelColor.Location = New System.Drawing.Point(78, 79)
         Me.cboHopperBreakLabelColor.Name = "cboHopperBreakLabelColor"
         Me.cboHopperBreakLabelColor.Size = New System.Drawing.Size(31, 21)
@@ -724,7 +724,7 @@ Partial Class frmPreferences
         'cboShallowBreakLabelColor
         '
         Me.cboShallowBreakLabelColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboShallowBreakLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.BackColor
+        Me.cboShallowBreakLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboShallowBreakLabelColor.Location = New System.Drawing.Point(78, 79)
         Me.cboShallowBreakLabelColor.Name = "cboShallowBreakLabelColor"
         Me.cboShallowBreakLabelColor.Size = New System.Drawing.Size(31, 21)
@@ -900,7 +900,7 @@ Partial Class frmPreferences
         'cboStakeLabelColor
         '
         Me.cboStakeLabelColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboStakeLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.BackColor
+        Me.cboStakeLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboStakeLabelColor.Location = New System.Drawing.Point(108, 106)
         Me.cboStakeLabelColor.Name = "cboStakeLabelColor"
         Me.cboStakeLabelColor.Size = New System.Drawing.Size(31, 21)

@@ -265,7 +265,7 @@ Partial Class frmProperties
         'cboTextColor
         '
         Me.cboTextColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboTextColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Image
+        Me.cboTextColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboTextColor.Location = New System.Drawing.Point(283, 44)
         Me.cboTextColor.Name = "cboTextColor"
         Me.cboTextColor.Size = New System.Drawing.Size(31, 21)
@@ -336,7 +336,7 @@ Partial Class frmProperties
         Me.txtFirstSpaceY.Location = New System.Drawing.Point(154, 76)
         Me.txtFirstSpaceY.Maximum = 72
         Me.txtFirstSpaceY.Name = "txtFirstSpaceY"
-        Me.txtFirstSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.ConstrainToMinMax
+        Me.txtFirstSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
         Me.txtFirstSpaceY.Precision = 2
         Me.txtFirstSpaceY.Size = New System.Drawing.Size(55, 20)
         Me.txtFirstSpaceY.TabIndex = 9
@@ -357,7 +357,7 @@ Partial Class frmProperties
         Me.txtFirstSpaceX.Location = New System.Drawing.Point(155, 50)
         Me.txtFirstSpaceX.Maximum = 72
         Me.txtFirstSpaceX.Name = "txtFirstSpaceX"
-        Me.txtFirstSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.ConstrainToMinMax
+        Me.txtFirstSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
         Me.txtFirstSpaceX.Precision = 2
         Me.txtFirstSpaceX.Size = New System.Drawing.Size(55, 20)
         Me.txtFirstSpaceX.TabIndex = 7
@@ -378,7 +378,7 @@ Partial Class frmProperties
         Me.txtSpaceY.Location = New System.Drawing.Point(154, 24)
         Me.txtSpaceY.Maximum = 72
         Me.txtSpaceY.Name = "txtSpaceY"
-        Me.txtSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.ConstrainToMinMax
+        Me.txtSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
         Me.txtSpaceY.Precision = 2
         Me.txtSpaceY.Size = New System.Drawing.Size(55, 20)
         Me.txtSpaceY.TabIndex = 3
@@ -398,7 +398,7 @@ Partial Class frmProperties
         Me.txtSpaceX.AcceptsMaxValue = True
         Me.txtSpaceX.Location = New System.Drawing.Point(75, 24)
         Me.txtSpaceX.Name = "txtSpaceX"
-        Me.txtSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.ConstrainToMinMax
+        Me.txtSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
         Me.txtSpaceX.Precision = 2
         Me.txtSpaceX.Size = New System.Drawing.Size(55, 20)
         Me.txtSpaceX.TabIndex = 1

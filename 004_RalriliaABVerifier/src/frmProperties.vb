@@ -759,10 +759,10 @@ Friend NotInheritable Class frmProperties
 
     Private Sub InitGridTabPage(ByVal GridEntity As ABGrid)
 
-        txtSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.UseNearestWithinRangeElseFallbackToDefault
-        txtSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.UseNearestWithinRangeElseFallbackToDefault
-        txtFirstSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.UseNearestWithinRangeElseFallbackToDefault
-        txtFirstSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.UseNearestWithinRangeElseFallbackToDefault
+        txtSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
+        txtSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
+        txtFirstSpaceX.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
+        txtFirstSpaceY.OutOfRangeBehavior = Ralrilia.Controls.LengthTextBox.OutOfRangeBehaviorType.SetToNearestValidValue
 
         ' Get values for each of the grid parameters
         With GridEntity

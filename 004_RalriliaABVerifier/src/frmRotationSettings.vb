@@ -32,7 +32,7 @@ Friend NotInheritable Class frmRotationSettings
 
     Private Sub txtRotation_ValueChanged(ByVal sender As Object, ByVal e As Ralrilia.Controls.LengthTextBox.ValueChangedEventArgs) Handles txtRotation.ValueChanged
         ' Only key-driven changes move the slider; other changes to the box leave it alone.
-        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Key Then
+        If e.Action = Ralrilia.Controls.LengthTextBox.Action.Manual Then
             sbarRotationSlider.Value = e.NewValue
         End If
     End Sub

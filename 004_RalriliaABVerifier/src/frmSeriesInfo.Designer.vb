@@ -187,7 +187,7 @@ Partial Class frmSeriesInfo
         'cboLabelColor
         '
         Me.cboLabelColor.ColorPanelOffset = New System.Drawing.Size(0, 0)
-        Me.cboLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.StandardColors
+        Me.cboLabelColor.DisplayStyle = Ralrilia.Controls.ColorPickerCtrl.ColorPickerCtrl.Styles.Text
         Me.cboLabelColor.Location = New System.Drawing.Point(102, 174)
         Me.cboLabelColor.Name = "cboLabelColor"
         Me.cboLabelColor.Size = New System.Drawing.Size(31, 21)

@@ -1,0 +1,69 @@
+Imports System.Reflection
+Imports Ralrilia.ABVerifier
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program behind the licence check, the way Main does once CheckSerialKey passes:
+''' the dealer table (filled by the test in place of the Access list) and frmMain.
+''' </summary>
+Friend Module TestSupport
+
+    Friend Function StartMain() As frmMain
+        Main.CustomerTable = New dbCustomersDataTable()
+        Dim mainForm As New frmMain()
+        ' frmMain opens each command-line argument as a plot; under the test runner those are the
+        ' runner's own arguments, so the "unable to read" boxes are closed as they come.
+        AnswerDialogs(DialogResult.OK, Sub() mainForm.Show())
+        Application.DoEvents()
+        Return mainForm
+    End Function
+
+    ''' <summary>A designer field or private member of a form, by its name.</summary>
+    Friend Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
+        Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+        Dim prop As PropertyInfo = owner.GetType().GetProperty(name, flags)
+        If prop IsNot Nothing Then Return CType(prop.GetValue(owner, Nothing), T)
+        Return CType(owner.GetType().GetField(name, flags).GetValue(owner), T)
+    End Function
+
+    ''' <summary>Calls a private method of an object, as its own event wiring would.</summary>
+    Friend Function Invoke(ByVal owner As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Return owner.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(owner, args)
+    End Function
+
+    ''' <summary>
+    ''' Runs an action that shows a modal dialog, and answers the dialog with the given action once it is up.
+    ''' </summary>
+    Friend Sub AnswerDialog(ByVal answer As Action(Of Form), ByVal show As Action, Optional ByVal everyDialog As Boolean = False)
+        Dim known As New List(Of Form)(Application.OpenForms.Cast(Of Form)())
+        Dim timer As New Timer() With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                       If Not known.Contains(f) AndAlso f.Visible Then
+                                           If everyDialog Then known.Add(f) Else timer.Stop()
+                                           answer(f)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            show()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>Answers a message box or dialog with a result.</summary>
+    Friend Sub AnswerDialog(ByVal result As DialogResult, ByVal show As Action)
+        AnswerDialog(Sub(f) f.DialogResult = result, show)
+    End Sub
+
+    '''<summary>Answers every dialog that comes up while the action runs with the same result.</summary>
+    Friend Sub AnswerDialogs(ByVal result As DialogResult, ByVal show As Action)
+        AnswerDialog(Sub(f) f.DialogResult = result, show, True)
+    End Sub
+
+End Module
