@@ -3,26 +3,88 @@ Imports Ralrilia.ABVerifier
 Public Class BuildTests
 
     <Fact>
-    Public Sub FileNewOpensANumberedPlotWindow()
+    Public Sub FileNewOpensNumberedWindowsThatTheWindowsMenuListsAndClosesAll()
         Dim mainForm As frmMain = StartMain()
         Try
-            Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
+            Assert.True(mainForm.MainMenuStrip.Items.Count > 0)
+            Dim first As frmABVerifier = NewPlot(mainForm)
+            Dim second As frmABVerifier = NewPlot(mainForm)
+            Assert.Equal(2, mainForm.MdiChildren.Length)
+            Assert.NotEqual(first.Text, second.Text)
+
+            Dim windowsMenu As ToolStripMenuItem = Member(Of ToolStripMenuItem)(mainForm, "mnuWindows")
+            Dim listed As List(Of String) = windowsMenu.DropDownItems.OfType(Of ToolStripMenuItem)().Where(Function(i) TypeOf i.Tag Is frmABVerifier).Select(Function(i) i.Text).ToList()
+            Assert.Equal({first.Text, second.Text}, listed)
+
+            Member(Of ToolStripMenuItem)(mainForm, "mnuWindowsCloseAll").PerformClick()
             Application.DoEvents()
-            Assert.Single(mainForm.MdiChildren)
-            Assert.IsType(Of frmABVerifier)(mainForm.MdiChildren(0))
+            Assert.Empty(mainForm.MdiChildren)
+            Assert.False(windowsMenu.DropDownItems.OfType(Of ToolStripMenuItem)().Any(Function(i) TypeOf i.Tag Is frmABVerifier))
         Finally
             mainForm.Dispose()
         End Try
     End Sub
 
     <Fact>
-    Public Sub ClearAllObjectsAsksFirst()
+    Public Sub AboutShowsTheSplashWithItsLogo()
         Dim mainForm As frmMain = StartMain()
         Try
-            Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
-            AnswerDialog(DialogResult.No, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsClearAllObjects").PerformClick())
+            Dim shown As Form = Nothing
+            Dim logo As Image = Nothing
+            AnswerDialog(Sub(f)
+                             shown = f
+                             logo = Member(Of PictureBox)(f, "picLogo").Image
+                             Member(Of Button)(f, "btnOK").PerformClick()
+                         End Sub, Sub() Member(Of ToolStripButton)(mainForm, "btnAbout").PerformClick())
+            Assert.IsType(Of frmSplashScreen)(shown)
+            Assert.NotNull(logo)
         Finally
             mainForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ToolsFlipAndRotateChangeThePlot()
+        Dim mainForm As frmMain = StartMain()
+        Try
+            Dim plot As frmABVerifier = NewPlot(mainForm)
+            Dim doc As ABDocument = plot.Document
+            Dim flipX As Boolean = doc.PrimaryPlot.FlipX
+            Dim flipY As Boolean = doc.PrimaryPlot.FlipY
+
+            Member(Of ToolStripMenuItem)(mainForm, "mnuToolsFlipHand").PerformClick()
+            Assert.Equal(Not flipX, doc.PrimaryPlot.FlipX)
+            Member(Of ToolStripMenuItem)(mainForm, "mnuToolsFlipEnds").PerformClick()
+            Assert.Equal(Not flipY, doc.PrimaryPlot.FlipY)
+
+            Member(Of ToolStripMenuItem)(mainForm, "mnuToolsRotateCW").PerformClick()
+            Assert.Equal(Global.Ralrilia.ABVerifier.My.MySettings.Default.RotationAngle, Math.Abs(doc.Rotation))
+            Member(Of ToolStripMenuItem)(mainForm, "mnuToolsRotateCCW").PerformClick()
+            Assert.Equal(0.0F, doc.Rotation)
+            Assert.True(doc.IsDirty)
+        Finally
+            AnswerDialogs(DialogResult.No, Sub() mainForm.Dispose())
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ClearDimensionsThenClearAllObjectsEmptyTheDrawingList()
+        Dim mainForm As frmMain = StartMain()
+        Try
+            Dim doc As ABDocument = NewPlot(mainForm).Document
+            Dim pseudo As ABSeries = doc.PrimaryPlot.PseudoSeries
+            Dim line As New ABLine(New ABPoint(pseudo), New ABPoint(pseudo))
+            doc.AddEntity(line)
+            doc.AddEntity(New ABLinearDimension(New ABPoint(pseudo), New ABPoint(pseudo)))
+
+            AnswerDialog(DialogResult.No, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsClearDimensions").PerformClick())
+            Assert.Equal(2, doc.DrawingObjectList.Count)
+            AnswerDialog(DialogResult.Yes, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsClearDimensions").PerformClick())
+            Assert.Equal({CType(line, IABObject)}, doc.DrawingObjectList)
+            AnswerDialog(DialogResult.Yes, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsClearAllObjects").PerformClick())
+            Assert.Empty(doc.DrawingObjectList)
+        Finally
+            AnswerDialogs(DialogResult.No, Sub() mainForm.Dispose())
         End Try
     End Sub
 

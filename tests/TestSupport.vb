@@ -19,6 +19,13 @@ Friend Module TestSupport
         Return mainForm
     End Function
 
+    ''' <summary>File > New: the new plot window.</summary>
+    Friend Function NewPlot(ByVal mainForm As frmMain) As frmABVerifier
+        Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
+        Application.DoEvents()
+        Return DirectCast(mainForm.ActiveMdiChild, frmABVerifier)
+    End Function
+
     ''' <summary>A designer field or private member of a form, by its name.</summary>
     Friend Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
         Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
