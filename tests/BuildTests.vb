@@ -3,6 +3,18 @@ Imports Ralrilia.ABVerifier
 Public Class BuildTests
 
     <Fact>
+    Public Sub StartStopsAtTheLicenceCheck()
+        Dim captions As New List(Of String)
+        AnswerDialog(Sub(f)
+                         captions.Add(f.Text)
+                         f.DialogResult = DialogResult.OK
+                     End Sub, Sub() Main.Main(), True)
+        ' The product's key is not in this source, so the check refuses with one error box and no window opens.
+        Assert.Single(captions)
+        Assert.False(Application.OpenForms.OfType(Of frmMain)().Any())
+    End Sub
+
+    <Fact>
     Public Sub FileNewOpensNumberedWindowsThatTheWindowsMenuListsAndClosesAll()
         Dim mainForm As frmMain = StartMain()
         Try
