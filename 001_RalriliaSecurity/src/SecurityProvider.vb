@@ -288,7 +288,7 @@ Friend NotInheritable Class SecurityProvider
 
                 Case SerialKeyStatus.InvalidExpiredDate, _
                      SerialKeyStatus.InvalidSerialKey
-                    Throw New Exception("Your serial key is not invalid.")
+                    Throw New Exception("Your serial key is invalid.")
 
                 Case SerialKeyStatus.FinalExpiredSerialKey
                     Throw New Exception("The program has been disabled. Please contact Ralrilia Industries Ltd. for the renewal.")
