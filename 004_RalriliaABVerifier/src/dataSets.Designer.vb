@@ -436,6 +436,7 @@ Public NotInheritable Class dbCustomersDataTableAdapter
     Public Sub New()
         Dim dbPath As String = System.IO.Path.Combine(System.IO.Path.Combine(System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Ralrilia Industries Ltd\AB Verifier"), dbName)
         If Not IO.File.Exists(dbPath) Then
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(dbPath))
             Dim installPath As String = System.IO.Path.Combine(My.Application.Info.DirectoryPath, dbName)
             If IO.File.Exists(installPath) Then
                 IO.File.Copy(installPath, dbPath)
