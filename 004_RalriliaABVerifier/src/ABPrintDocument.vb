@@ -390,11 +390,76 @@ Partial Friend NotInheritable Class ABPrintDocument
 
     End Sub
 
+    '--------------------------------
+    ' PrintPage (PrintDocument.PrintPage Event Handler, attached in the constructor)
+    '--------------------------------
+    Private Sub ABPrintDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+
+        Dim grfx As Graphics = e.Graphics
+        Dim RowHeight As Single = _RegularFontPrint.GetHeight(grfx)
+
+        If Not _PrintPlotNow AndAlso Not (_PrimaryPlotPrinted AndAlso _SecondaryPlotPrinted) Then
+            ' Data pages come first (BeginPrint sets _PrintPlotNow when data is not printed),
+            ' each plot list on its own pages. PrintPlotData picks up a list where the last page
+            ' left it (_LineIndex).
+            If Not _PrimaryPlotPrinted Then
+                If Not PrintPlotData(grfx, _Document.PrimaryPlot.PlotName, _Document.PrimaryPlot.StakeDistance, _PrimaryPlotPointList, _
+                                     e.MarginBounds.Top, RowHeight, e.MarginBounds.Left, e.MarginBounds.Right, e.MarginBounds.Bottom) Then
+                    ' The primary list is done; the secondary list starts from its top.
+                    _PrimaryPlotPrinted = True
+                    _LineIndex = 0
+                End If
+            Else
+                If Not PrintPlotData(grfx, _Document.SecondaryPlot.PlotName, _Document.SecondaryPlot.StakeDistance, _SecondaryPlotPointList, _
+                                     e.MarginBounds.Top, RowHeight, e.MarginBounds.Left, e.MarginBounds.Right, e.MarginBounds.Bottom) Then
+                    _SecondaryPlotPrinted = True
+                    _LineIndex = 0
+                End If
+            End If
+
+            If _PrimaryPlotPrinted AndAlso _SecondaryPlotPrinted Then
+                ' Both lists are done. The plot page follows (landscape, through
+                ' QueryPageSettings) under the same guard BeginPrint uses for a plot only job.
+                _PrintPlotNow = _PrintPlot AndAlso _Document.PrimaryPlot.StakeDistance <> 0
+                e.HasMorePages = _PrintPlotNow
+            Else
+                e.HasMorePages = True
+            End If
+
+        Else
+            ' The plot page is the last page. It also takes the first page when there is no data
+            ' to list.
+            If _PrintPlot AndAlso _Document.PrimaryPlot.StakeDistance <> 0 Then
+                _PlotCanvas = grfx
+                _PlotViewport = RectangleF.Intersect(e.MarginBounds, e.PageBounds)
+                RaiseEvent PrintPlotNow(Me, EventArgs.Empty)
+                ' PrintPlot clips the page to the viewport; the footer below lies outside it.
+                grfx.ResetClip()
+            End If
+            _PrintPlotNow = False
+            e.HasMorePages = False
+        End If
+
+        ' The footer sits in the bottom margin: the document name on the left and the page
+        ' number on the right.
+        Dim rFooter As RectangleF = New RectangleF(e.MarginBounds.Left, e.MarginBounds.Bottom, e.MarginBounds.Width, RowHeight)
+        Dim sf As StringFormat = New StringFormat(StringFormat.GenericDefault)
+        grfx.DrawString(DocumentName, _ItalicFontPrint, Brushes.Black, rFooter, sf)
+        sf.Alignment = StringAlignment.Far
+        grfx.DrawString(String.Format("Page {0}", _PageNumber), _ItalicFontPrint, Brushes.Black, rFooter, sf)
+
+        _PageNumber += 1
+
+    End Sub
+
     Private Sub ABPrintDocument_EndPrint(sender As Object, e As PrintEventArgs) Handles Me.EndPrint
         ' Once a job ends, Canvas returns Nothing and Viewport is empty, so callers cannot
         ' keep drawing on the Graphics of a finished page.
         _PlotViewport = RectangleF.Empty
         _PlotCanvas = Nothing
+        ' The point lists carry the "(continue)" marks of this job, so the next job builds them
+        ' again.
+        Me.Reset()
     End Sub
 
 #End Region

@@ -75,9 +75,10 @@ Partial Friend NotInheritable Class frmPrint
 
 			End Try
 
-		Catch ex As Exception
+		Catch ex As Exception When Not (TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException)
 			' After an error the function falls through and returns an empty structure with
-			' Nothing names, which the caller treats as "no printer info".
+			' Nothing names, which the caller treats as "no printer info". A missing winspool.drv
+			' (or entry point) is not an error here; it goes to the caller.
 			MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try
 
@@ -263,7 +264,19 @@ Partial Friend NotInheritable Class frmPrint
 		If lstPrinters.SelectedItems.Count = 1 Then
 
 			Dim itmSelectedPrinter As ListViewItem = lstPrinters.SelectedItems(0)
-			Dim PrinterInfo As PRINTER_INFO = GetPrinterInfo(itmSelectedPrinter.Name)
+			Dim PrinterInfo As PRINTER_INFO
+			Try
+				PrinterInfo = GetPrinterInfo(itmSelectedPrinter.Name)
+			Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+				' Where winspool.drv is not available the printer is shown without its status,
+				' location and comment, and Print stays enabled for a valid printer.
+				lblStatusValue.Text = String.Empty
+				lblLocationValue.Text = String.Empty
+				lblCommentValue.Text = String.Empty
+				btnProperties.Enabled = False
+				btnPrint.Enabled = CType(itmSelectedPrinter.Tag, PrinterSettings).IsValid
+				Return
+			End Try
 
 			' An empty name means GetPrinterInfo failed, and control falls through to clear the
 			' labels and disable Print.
