@@ -640,11 +640,19 @@ Friend NotInheritable Class ABGraphControl
     ''' <summary>
     ''' Key presses made while another control had focus never reached KeyDown or KeyUp, so the A
     ''' and B key states are read from Windows when focus returns. The high bit, 32768, is set while
-    ''' a key is down.
+    ''' a key is down. Where user32 has no GetKeyState (Mono), both keys count as up.
     ''' </summary>
     Private Sub ABGraphControl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
-        Me._KeyADown = ((GetKeyState(System.Windows.Forms.Keys.A) And 32768) = 32768)
-        Me._KeyBDown = ((GetKeyState(System.Windows.Forms.Keys.B) And 32768) = 32768)
+        Try
+            Me._KeyADown = ((GetKeyState(System.Windows.Forms.Keys.A) And 32768) = 32768)
+            Me._KeyBDown = ((GetKeyState(System.Windows.Forms.Keys.B) And 32768) = 32768)
+        Catch ex As EntryPointNotFoundException
+            Me._KeyADown = False
+            Me._KeyBDown = False
+        Catch ex As DllNotFoundException
+            Me._KeyADown = False
+            Me._KeyBDown = False
+        End Try
     End Sub
 
     ''' <summary>
@@ -780,6 +788,188 @@ Friend NotInheritable Class ABGraphControl
 
                 End If
         End Select
+    End Sub
+
+    ''' <summary>
+    ''' A middle drag pans the plot. In picking mode a left drag stretches the selection box, or
+    ''' drags a handle of the active object once the mouse has moved DragSensitive pixels; the
+    ''' original handle is kept in _DragPoint for Ctrl+Z. Any other command tracks the snap point
+    ''' and, after the first click, the second point of the preview.
+    ''' </summary>
+    Private Sub ABGraphControl_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+        If Me._TransformMatrix Is Nothing Then Exit Sub
+
+        If e.Button = MouseButtons.Middle Then
+            If Not Me._OriginalPanPoint.IsEmpty Then
+                'Move the plot by the distance the mouse moved since the last event
+                Me._AutoScale = False
+                Me._dx += e.X - Me._OriginalPanPoint.X
+                Me._dy += e.Y - Me._OriginalPanPoint.Y
+                Me._OriginalPanPoint = e.Location
+                Me.ClearBuffer()
+                Me.DrawPlot(False)
+            End If
+
+        ElseIf Me._ActiveCommand = Commands.PickingMode Then
+            If e.Button <> MouseButtons.Left Then Exit Sub
+
+            If Not Me._FirstCorner.IsEmpty Then
+                'We are making a drag selection. The box runs from the first corner to the mouse.
+                Me._OtherCorner = e.Location
+                Me._SelectionBox = Rectangle.FromLTRB(Math.Min(Me._FirstCorner.X, Me._OtherCorner.X), _
+                                                      Math.Min(Me._FirstCorner.Y, Me._OtherCorner.Y), _
+                                                      Math.Max(Me._FirstCorner.X, Me._OtherCorner.X), _
+                                                      Math.Max(Me._FirstCorner.Y, Me._OtherCorner.Y))
+                Me._SecondBufferRequired = True
+                Me.DrawPlot(False)
+
+            ElseIf Me._ActiveObject IsNot Nothing Then
+                If Not Me._ObjectDragActivated Then
+                    ' The location is kept from the first move with the button down, and the
+                    ' handle is looked up there once the mouse has gone far enough from it.
+                    If Me._OriginalDragLocation.IsEmpty Then
+                        Me._OriginalDragLocation = e.Location
+                    ElseIf Me.GetDistance(Me._OriginalDragLocation, e.Location) >= My.Settings.DragSensitive Then
+                        'Points of a series can only be moved when the user allows it
+                        If TypeOf Me._ActiveObject Is ABPoint AndAlso Not My.Settings.AllowDragPoint Then Exit Sub
+
+                        Dim DragObject As IABObject
+                        DragObject = Me._ActiveObject.GetDragPoint(Me._OriginalDragLocation, My.Settings.SelectionSensitive)
+                        If DragObject Is Nothing Then Exit Sub
+
+                        'Remember where the handle was so that Ctrl+Z can put it back
+                        Me._DragPoint = DirectCast(DirectCast(DragObject, ABPoint).Clone(), ABPoint)
+                        Me._DragPoint.Tag = DragObject
+
+                        ' A text is grabbed anywhere in its box, so the offset from the mouse to
+                        ' its text point is kept and the text does not jump to the mouse.
+                        If TypeOf Me._ActiveObject Is ABTextBase AndAlso _
+                                DragObject Is DirectCast(Me._ActiveObject, ABTextBase).TextPoint Then
+                            Dim TextPoint As ABPoint = DirectCast(DragObject, ABPoint)
+                            If Not TextPoint.IsScreenCoordinateDefined Then
+                                TextPoint.CalculateScreenCoordinates(Me._TransformMatrix)
+                            End If
+                            Me._TextDragOffset = New Size(CInt(TextPoint.ScreenCoordinates.X) - Me._OriginalDragLocation.X, _
+                                                          CInt(TextPoint.ScreenCoordinates.Y) - Me._OriginalDragLocation.Y)
+                        End If
+
+                        Me.SetStatusMessage("Release the mouse at the new location (hold down A or B to keep that distance, CTRL+Z to undo).")
+                        Me._ObjectDragActivated = True
+                    End If
+                End If
+
+                If Me._ObjectDragActivated Then
+                    Dim NewPoint As ABPoint
+                    Dim Location As Point = Point.Add(e.Location, Me._TextDragOffset)
+                    Dim RelativePoint As ABPoint = DirectCast(Me._DragPoint.Tag, ABPoint)
+
+                    If Me._KeyADown Then
+                        NewPoint = Me.GetPlotPointFromScreenLocation(Location, RelativePoint, DragMode.FixALocation)
+                    ElseIf Me._KeyBDown Then
+                        NewPoint = Me.GetPlotPointFromScreenLocation(Location, RelativePoint, DragMode.FixBLocation)
+                    Else
+                        NewPoint = Me.GetPlotPointFromScreenLocation(Location, RelativePoint, DragMode.FreeMode)
+                    End If
+
+                    'Off the plot there is no valid point, so the handle stays where it was
+                    If NewPoint Is Nothing Then Exit Sub
+
+                    NewPoint.CalculateScreenCoordinates(Me._TransformMatrix)
+                    Me._ActiveObject.SetDragPointTo(NewPoint)
+                    Me._ActiveObject.CalculateScreenCoordinates(Me._TransformMatrix)
+                    RaiseEvent PointPositionChanged(Me, EventArgs.Empty)
+                    Me._Document.SetDocumentDirty(True)
+                End If
+            End If
+
+        Else
+            'Look for a point to snap to: series points first, then the stakes, then the drawing objects
+            Dim SnapSize As Single = My.Settings.SnapSensitive
+            Dim SnapArea As New RectangleF(e.X - SnapSize, e.Y - SnapSize, SnapSize * 2, SnapSize * 2)
+            Dim SnapPoint As ABPoint = Nothing
+
+            For Each p As ABPoint In Me._AllPointList
+                If Not p.IsScreenCoordinateDefined Then
+                    p.CalculateScreenCoordinates(Me._TransformMatrix)
+                End If
+                If p.GetSnapPoint(SnapArea) IsNot Nothing Then
+                    SnapPoint = p
+                    Exit For
+                End If
+            Next
+
+            If SnapPoint Is Nothing Then
+                For Each p As ABPoint In New ABPoint() {Me._PointA, Me._PointB, Me._PointX, Me._PointY}
+                    If p Is Nothing OrElse Not p.IsValid Then Continue For
+                    If Not p.IsScreenCoordinateDefined Then
+                        p.CalculateScreenCoordinates(Me._TransformMatrix)
+                    End If
+                    If p.GetSnapPoint(SnapArea) IsNot Nothing Then
+                        SnapPoint = p
+                        Exit For
+                    End If
+                Next
+            End If
+
+            If SnapPoint Is Nothing Then
+                For Each objDrawingEntity As IABObject In Me._Document.DrawingObjectList
+                    If Not objDrawingEntity.IsValid Then Continue For
+                    SnapPoint = DirectCast(objDrawingEntity.GetSnapPoint(SnapArea), ABPoint)
+                    If SnapPoint IsNot Nothing Then Exit For
+                Next
+            End If
+
+            If Me._Point1 Is Nothing Then
+                'Only the snap square can change before the first click
+                If Me._SnapPoint IsNot SnapPoint Then
+                    Me._SnapPoint = SnapPoint
+                    Me.DrawPlot(False)
+                End If
+                Exit Sub
+            End If
+
+            Me._SnapPoint = SnapPoint
+            ' Points reset by a matrix change get their screen coordinates on demand.
+            If Not Me._Point1.IsScreenCoordinateDefined Then
+                Me._Point1.CalculateScreenCoordinates(Me._TransformMatrix)
+            End If
+
+            Select Case Me._ActiveCommand
+                Case Commands.DrawPerimeterDimension
+                    'The end point has to be another point of the start point's series
+                    If Me._SnapPoint IsNot Nothing AndAlso Me._SnapPoint IsNot Me._Point1 AndAlso _
+                            Me._SnapPoint.Series Is Me._Point1.Series Then
+                        Me._Point2 = Me._SnapPoint
+                    Else
+                        Me._Point2 = Nothing
+                    End If
+
+                Case Commands.DrawLine, Commands.DrawLinearDimension, Commands.DrawLeader
+                    If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
+                        'Keep the second point horizontal or vertical from the first one on screen
+                        Dim ptf1 As PointF = Me._Point1.ScreenCoordinates
+                        If Math.Abs(e.X - ptf1.X) >= Math.Abs(e.Y - ptf1.Y) Then
+                            Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(e.X, ptf1.Y)))
+                        Else
+                            Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(ptf1.X, e.Y)))
+                        End If
+                    ElseIf Me._SnapPoint IsNot Nothing Then
+                        Me._Point2 = Me._SnapPoint
+                    Else
+                        Me._Point2 = Me.GetPlotPointFromScreenLocation(e.Location)
+                    End If
+
+                Case Else
+                    If Me._SnapPoint IsNot Nothing Then
+                        Me._Point2 = Me._SnapPoint
+                    Else
+                        Me._Point2 = Me.GetPlotPointFromScreenLocation(e.Location)
+                    End If
+            End Select
+
+            Me._SecondBufferRequired = True
+            Me.DrawPlot(False)
+        End If
     End Sub
 
     ''' <summary>
@@ -2192,6 +2382,15 @@ Friend NotInheritable Class ABGraphControl
             'If it is a point then it is transparent and a another point will be visible.
             Me.DrawObjectState(grfx)
         End If
+
+    End Sub
+
+    Private Sub DrawToScreenPickingMode(ByVal grfxBitmap As Graphics)
+        If Me._SelectionBox.IsEmpty Then Return
+
+        'Redraw the current selection box
+        grfxBitmap.FillRectangle(Me._BrushSelection, Me._SelectionBox)
+        grfxBitmap.DrawRectangle(Me._PenDashWhite, Me._SelectionBox)
 
     End Sub
 

@@ -340,7 +340,7 @@ Friend Class ABPerimeterDimension
         Dim EndIndex As Integer = _Series.IndexOf(_EndPoint)
         Dim TempIndex As Integer
 
-        If StartIndex < 0 AndAlso EndIndex < 0 Then
+        If StartIndex < 0 OrElse EndIndex < 0 Then
             Exit Function
         End If
         If EndIndex < StartIndex Then
