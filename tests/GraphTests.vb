@@ -92,7 +92,7 @@ Public Class GraphTests
         Try
             Dim plot As Plot = OpenPlot(mainForm)
             ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono the grid's new row cannot take them: see the report)
+            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
             plot.Document.BeginInit()
             Dim p1 As New ABPoint(series, Nothing)
@@ -135,7 +135,7 @@ Public Class GraphTests
         Try
             Dim plot As Plot = OpenPlot(mainForm)
             ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono the grid's new row cannot take them: see the report)
+            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
             plot.Document.BeginInit()
             Dim p1 As New ABPoint(series, Nothing)
@@ -181,7 +181,7 @@ Public Class GraphTests
         Try
             Dim plot As Plot = OpenPlot(mainForm)
             ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono the grid's new row cannot take them: see the report)
+            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
             plot.Document.BeginInit()
             Dim p1 As New ABPoint(series, Nothing)
