@@ -31,6 +31,32 @@ Public NotInheritable Class ColorPickerCtrl
 
 #End Region
 
+#Region " Constructors "
+
+    Public Sub New()
+
+        ' This call is required by the Windows Form Designer.
+        InitializeComponent()
+
+        ' Every host gives the picker 31 x 21 and the Size setter ignores the value, so the size
+        ' is set here: the color on the left, the 12 x 20 arrow area on the right.
+        MyBase.Size = New Size(31, 21)
+        ' White is the DefaultValue of Value.
+        _Brush = New SolidBrush(Color.White)
+        ' The "A" of the Text style, drawn at (4, 2) above the color bar.
+        _Font = New Font("Arial", 9.0!, FontStyle.Bold)
+        ' _Rect1 is the Background swatch, _Rect2 the Text color bar under the "A", and _Rect3
+        ' the arrow hit area, whose 8 x 18 cell at (21, 1) fits inside the outline.
+        _Rect1 = New Rectangle(3, 3, 14, 14)
+        _Rect2 = New Rectangle(3, 15, 14, 3)
+        _Rect3 = New Rectangle(19, 0, 12, 20)
+        ' The down arrow, centered in the arrow cell.
+        _ArrowPoints = New Point() {New Point(23, 9), New Point(28, 9), New Point(25, 12)}
+        Me.ColorPanelCtrl = New ColorPanelCtrl()
+    End Sub
+
+#End Region
+
 #Region " Properties "
 
     Public Shadows Property Size() As System.Drawing.Size
