@@ -197,9 +197,9 @@ Public Module Common
                         [in] = integerValue / denom
                     End If
                 Else
-                    'OK, if it did not work, it must be the long form notation. Like 3'-3 3/16" or 1.0'- 4 1/2" or 2' 3", etc...
+                    'OK, if it did not work, it must be the long form notation. Like 3'-3 3/16" or 1.0'- 4 1/2" or 2' 3" or 5'-1/2", etc...
                     'all possibilities start with a distance in feet.
-                    groups = RegularExpressions.Regex.Match(StringValue, "^(([0-9]*(\.[0-9]*)?)'[- ]?)?((([0-9]*)?((\.[0-9]*)|( ([0-9]*)/([0-9]*)))?)""?)?$")
+                    groups = RegularExpressions.Regex.Match(StringValue, "^(([0-9]*(\.[0-9]*)?)'[- ]*)?((([0-9]*)?((\.[0-9]*)|((?: |(?<![0-9]))([0-9]*)/([0-9]*)))?)""?)?$")
                     ' Group 2 is the feet number, 5 the inch text without its quote mark, 6
                     ' the whole inches, and 10 and 11 the fraction. For example, "2' 3"" gives
                     ' feet "2" and inches "3".
@@ -216,7 +216,7 @@ Public Module Common
                                 [in] = CDbl(inchText)
                             Else
                                 'we have the whole inches form. Get whole inches and fraction values.
-                                Dim DenomVal As Double = groups.Groups(6).Value.Trim()
+                                Dim DenomVal As String = groups.Groups(6).Value.Trim()
                                 Dim numer As Double = groups.Groups(10).Value.Trim()
                                 Dim denom As Double = groups.Groups(11).Value.Trim()
                                 If denom = 0 Then
