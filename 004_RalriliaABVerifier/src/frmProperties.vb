@@ -211,6 +211,9 @@ Friend NotInheritable Class frmProperties
 
     Private Sub cboTextFont_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cboTextFont.DrawItem
 
+        ' Mono draws the edit box with index -1 while nothing is selected.
+        If e.Index < 0 Then Return
+
         Dim Font As Font = DirectCast(cboTextFont.Items(e.Index), Font)
         Dim Brush As Brush
 
@@ -379,7 +382,7 @@ Friend NotInheritable Class frmProperties
 
             Using p As New Pen(c)
 
-                Select Case e.Index
+                Select Case lstThickness.Items(e.Index)
                     Case ABLineBase.LineThickness.VeryThin
                         p.Width = 1
                         e.Graphics.DrawString(vbTab & "Very Thin", e.Font, b, e.Bounds, sf)
@@ -894,9 +897,7 @@ Friend NotInheritable Class frmProperties
         If Not _LineEntity Is Nothing Then
             _LineEntity.LineColor = cboLineColor.Value
             _LineEntity.DashStyle = CType(lstDashStyle.SelectedIndex, Drawing2D.DashStyle)
-            ' The stored thickness is the chosen LineThickness value converted to Single. The draw
-            ' handler matches list positions against the same enum, so its values must follow the
-            ' order added in InitLineTabPage.
+            ' The stored thickness is the chosen LineThickness value converted to Single.
             _LineEntity.Thickness = CType(lstThickness.SelectedItem, Single)
         End If
 
@@ -1005,6 +1006,18 @@ Friend NotInheritable Class frmProperties
                     My.Settings.DefaultGridLineColor = _LineEntity.LineColor
                     My.Settings.DefaultGridDashStyle = _LineEntity.DashStyle
                     My.Settings.DefaultGridLineThickness = _LineEntity.Thickness
+
+                ElseIf TypeOf _LineEntity Is ABCircle Then
+
+                    My.Settings.DefaultCircleLineColor = _LineEntity.LineColor
+                    My.Settings.DefaultCircleDashStyle = _LineEntity.DashStyle
+                    My.Settings.DefaultCircleLineThickness = _LineEntity.Thickness
+
+                ElseIf TypeOf _LineEntity Is ABRectangle Then
+
+                    My.Settings.DefaultRectangleLineColor = _LineEntity.LineColor
+                    My.Settings.DefaultRectangleDashStyle = _LineEntity.DashStyle
+                    My.Settings.DefaultRectangleLineThickness = _LineEntity.Thickness
 
                 End If
 
