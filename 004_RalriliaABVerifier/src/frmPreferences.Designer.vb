@@ -827,7 +827,6 @@ Partial Class frmPreferences
         '
         'txtInvalidPointSoundFile
         '
-        Me.txtInvalidPointSoundFile.CharacterCasing = System.Windows.Forms.CharacterCasing.Upper
         Me.txtInvalidPointSoundFile.Location = New System.Drawing.Point(21, 180)
         Me.txtInvalidPointSoundFile.Name = "txtInvalidPointSoundFile"
         Me.txtInvalidPointSoundFile.Size = New System.Drawing.Size(345, 20)

@@ -160,7 +160,6 @@ Partial Class frmSeriesInfo
         '
         'btnOK
         '
-        Me.btnOK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOK.Location = New System.Drawing.Point(141, 278)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(67, 23)
