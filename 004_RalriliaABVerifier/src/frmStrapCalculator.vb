@@ -9,6 +9,8 @@ Friend NotInheritable Class frmStrapCalculator
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
+        ' The webbing list is filled only when a visible grid is drawn.
+        If Not GridEntity.IsWebbingListCalculated Then GridEntity.CalculateWebbingList()
         _TotalFormFitStraps = (GridEntity.WebbingList.Count * 2)
 
         ' Matches the shaped-pool option, which the designer checks by default.
