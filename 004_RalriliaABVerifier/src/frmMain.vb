@@ -190,6 +190,7 @@ Friend NotInheritable Class frmMain
             Me.btnZoomAll.Enabled = True
             Me.btnLabel.Enabled = True
             Me.btnLabel.Checked = objChildForm.Document.DrawLabel
+            Me.mnuViewLabel.Checked = objChildForm.Document.DrawLabel
 
             Me.btnPickMode.Enabled = True
             Me.btnLinearDimension.Enabled = True
@@ -624,6 +625,8 @@ Friend NotInheritable Class frmMain
     Private Sub mnuViewLabel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLabel.Click, mnuViewLabel.Click
         Dim objChildForm As frmABVerifier = DirectCast(ActiveMdiChild, frmABVerifier)
         objChildForm.ShowHideLabels()
+        Me.btnLabel.Checked = objChildForm.Document.DrawLabel
+        Me.mnuViewLabel.Checked = objChildForm.Document.DrawLabel
     End Sub
 
     Private Sub mnuViewGrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGrid.Click, mnuViewGrid.Click
