@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 
-dotnet build RalriliaABVerifier.slnx -nologo -v q
+dotnet build RalriliaABVerifier.slnx -nologo -v q -clp:ErrorsOnly
 
 if [ -z "${DISPLAY:-}" ]; then
     Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
@@ -20,5 +20,10 @@ lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/p
 lpadmin -d PDF
 
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
-timeout 1800 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
+# Each run starts from a home of its own, so the user settings, AppData files and the registry
+# (recent files) that one run saves do not carry over to the next.
+export XDG_CACHE_HOME="${XDG_CACHE_HOME:-$HOME/.cache}"
+testhome=$(mktemp -d)
+trap 'rm -rf "$testhome"' EXIT
+HOME=$testhome timeout 1800 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
     tests/bin/Debug/net48/RalriliaABVerifier.Tests.dll -noappdomain "$@"
