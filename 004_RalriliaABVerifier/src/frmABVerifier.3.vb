@@ -295,6 +295,7 @@ Partial Friend NotInheritable Class frmABVerifier
             If ShowResult = Windows.Forms.DialogResult.OK AndAlso String.Compare(txtNotes.Text, NotesForm.Notes) <> 0 Then
                 txtNotes.Text = NotesForm.Notes
                 Document.SetDocumentDirty(False)
+                _PushDataRequired = True
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
