@@ -365,7 +365,7 @@ Partial Friend NotInheritable Class frmABVerifier
         ' At the first tab nothing happens. Otherwise the previous series opens on its last row.
         If TabControl.SelectedIndex > 0 Then
             TabControl.SelectedIndex -= 1
-            CType(TabControl.SelectedTab.Tag, ABGridControl).MoveLast()
+            If TypeOf TabControl.SelectedTab.Tag Is ABGridControl Then CType(TabControl.SelectedTab.Tag, ABGridControl).MoveLast()
         End If
     End Sub
 
