@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 Next
                 ' The dialog defaults to as many new rows as are selected, placed relative to the
                 ' first selected point.
-                InsertRowsDialog.txtNumberOfRows.Value = SelectedPoints.Count
+                InsertRowsDialog.txtNumberOfRows.Value = Math.Min(SelectedPoints.Count, InsertRowsDialog.txtNumberOfRows.Maximum)
                 InsertRowsDialog.cboPoints.SelectedItem = SelectedPoints(0)
 
                 If InsertRowsDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
