@@ -521,6 +521,7 @@ Friend NotInheritable Class frmMain
         AddHandler objChildForm.Load, AddressOf frmABVerifier_Load
         AddHandler objChildForm.FormClosed, AddressOf frmABVerifier_FormClosed
         AddHandler objChildForm.TextChanged, AddressOf frmABVerifier_TextChanged
+        AddHandler objChildForm.SaveAsCompleted, AddressOf frmABVerifier_SaveAsCompleted
 
         objChildForm.MdiParent = Me
         objChildForm.Show()
