@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class frmABVerifier
 
             If Not series.IsBreakSeries Then
                 Dim IsPasteFormat As Boolean = False
-                Dim clipObj As IDataObject = Clipboard.GetDataObject()
+                Dim clipObj As IDataObject = If(Clipboard.GetDataObject(), New DataObject())
 
                 ' SetDataObject stores the list under its full type name, so this format is
                 ' present only for rows copied by the copy handler of this program. The item's Tag
