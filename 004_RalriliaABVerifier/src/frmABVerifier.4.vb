@@ -748,7 +748,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 Next
                 ' Passing False keeps the data only while this program runs, so it does not stay
                 ' on the clipboard after exit.
-                Clipboard.SetDataObject(clipBdList, False)
+                Clipboard.SetDataObject(New DataObject(GetType(AbPointClipboardList).FullName, clipBdList), False)
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -355,7 +355,7 @@ Partial Friend NotInheritable Class frmABVerifier
       For Each SelPoint As ABPoint In ABGraph.SelectedObjects
         ClipList.Add(New ABPointClipboard(SelPoint))
       Next
-      Clipboard.SetDataObject(ClipList, False)
+      Clipboard.SetDataObject(New DataObject(GetType(AbPointClipboardList).FullName, ClipList), False)
     Catch ex As Exception
       MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
