@@ -123,7 +123,12 @@ Partial Friend NotInheritable Class frmABVerifier
         If e.KeyCode = Keys.Down AndAlso cboCustomers.Items.Count > 0 Then
             cboCustomers.Select()
             e.SuppressKeyPress = True
-            NativeMethods.SendKeyDown()
+            Try
+                NativeMethods.SendKeyDown()
+            Catch ex As EntryPointNotFoundException
+                ' Without user32's SendInput (Mono) the list is opened directly.
+                cboCustomers.DroppedDown = True
+            End Try
             Exit Sub
         ElseIf e.KeyCode = Keys.Escape Then
             ' Escape is suppressed even with no matches.
