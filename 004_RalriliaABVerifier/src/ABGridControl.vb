@@ -84,6 +84,7 @@ Friend NotInheritable Class ABGridControl
 
         ' Columns are cleared first so calling this again does not duplicate them.
         If (Me.Columns.Count > 0) Then
+            Me.DataSource = Nothing
             Me.Columns.Clear()
         End If
 
