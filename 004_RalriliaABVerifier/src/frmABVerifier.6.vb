@@ -116,16 +116,24 @@ Partial Friend NotInheritable Class frmABVerifier
 
     <DebuggerStepThrough()> _
     Private Sub SetDisplayUnit(ByVal Redraw As Boolean)
-        ' Metric collapses Panel1 and imperial collapses Panel2. Collapsing one panel of a
-        ' SplitContainer shows the other, so switching units swaps the visible set. Every
-        ' non-metric system takes the imperial branch.
+        ' Metric collapses Panel1 and imperial collapses Panel2. The other panel is un-collapsed
+        ' first (Mono's SplitContainer does not do it by itself), so switching units swaps the
+        ' visible set. Every non-metric system takes the imperial branch.
         Select Case MyDocument.UnitSystem
             Case Main.UnitSystems.Metric
+                Me.splPlotInfo.Panel2Collapsed = False
+                Me.splRelationship.Panel2Collapsed = False
+                Me.splABDistance.Panel2Collapsed = False
+                Me.splXYDistance.Panel2Collapsed = False
                 Me.splPlotInfo.Panel1Collapsed = True
                 Me.splRelationship.Panel1Collapsed = True
                 Me.splABDistance.Panel1Collapsed = True
                 Me.splXYDistance.Panel1Collapsed = True
             Case Else
+                Me.splPlotInfo.Panel1Collapsed = False
+                Me.splRelationship.Panel1Collapsed = False
+                Me.splABDistance.Panel1Collapsed = False
+                Me.splXYDistance.Panel1Collapsed = False
                 Me.splPlotInfo.Panel2Collapsed = True
                 Me.splRelationship.Panel2Collapsed = True
                 Me.splABDistance.Panel2Collapsed = True
