@@ -101,6 +101,10 @@ Partial Friend NotInheritable Class frmABVerifier
             For Each PSeries As ABSeries In .PrimaryPlot.Series
                 AddSeriesTabPage(PrimarySeriesTabControl, PSeries)
             Next
+            ' The series pages go in before the "+" page the designer selected. Windows keeps that
+            ' page selected; Mono keeps the index, which now names a series page, and leaves "+"
+            ' shown. Selecting "+" by page makes both agree, so SelectTab below shows the series.
+            PrimarySeriesTabControl.SelectedTab = tabAddPrimarySeries
 
             For Each PSeries As ABSeries In .SecondaryPlot.Series
                 AddSeriesTabPage(SecondarySeriesTabControl, PSeries)
