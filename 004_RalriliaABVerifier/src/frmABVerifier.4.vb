@@ -431,7 +431,7 @@ Partial Friend NotInheritable Class frmABVerifier
 
             If Not series.IsBreakSeries Then
                 Dim IsPasteFormat As Boolean = False
-                Dim clipObj As IDataObject = Clipboard.GetDataObject()
+                Dim clipObj As IDataObject = If(Clipboard.GetDataObject(), New DataObject())
 
                 ' SetDataObject stores the list under its full type name, so this format is
                 ' present only for rows copied by the copy handler of this program. The item's Tag
@@ -558,7 +558,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 Next
                 ' The dialog defaults to as many new rows as are selected, placed relative to the
                 ' first selected point.
-                InsertRowsDialog.txtNumberOfRows.Value = SelectedPoints.Count
+                InsertRowsDialog.txtNumberOfRows.Value = Math.Min(SelectedPoints.Count, InsertRowsDialog.txtNumberOfRows.Maximum)
                 InsertRowsDialog.cboPoints.SelectedItem = SelectedPoints(0)
 
                 If InsertRowsDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -748,7 +748,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 Next
                 ' Passing False keeps the data only while this program runs, so it does not stay
                 ' on the clipboard after exit.
-                Clipboard.SetDataObject(clipBdList, False)
+                Clipboard.SetDataObject(New DataObject(GetType(AbPointClipboardList).FullName, clipBdList), False)
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
