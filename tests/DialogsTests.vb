@@ -1,5 +1,4 @@
 Imports System.ComponentModel
-Imports System.Configuration
 Imports System.Reflection
 Imports Ralrilia.ABVerifier
 Imports Ralrilia.Security
@@ -23,33 +22,6 @@ Public Class DialogsTests
                          End If
                      End Sub, show, True)
         Return others
-    End Function
-
-    ''' <summary>
-    ''' Runs an action whose dialog saves My.Settings, then saves the values back as they were.
-    ''' Mono writes empty values for the settings not set in this process, so all are set first.
-    ''' </summary>
-    Private Shared Sub KeepingUserSettings(ByVal action As Action)
-        Dim settings As Ralrilia.ABVerifier.My.MySettings = Ralrilia.ABVerifier.My.Settings
-        Dim before As New Dictionary(Of String, Object)
-        For Each prop As SettingsProperty In settings.Properties
-            before(prop.Name) = settings(prop.Name)
-            settings(prop.Name) = before(prop.Name)
-        Next
-        Try
-            action()
-        Finally
-            For Each name As String In before.Keys
-                settings(name) = before(name)
-            Next
-            settings.Save()
-        End Try
-    End Sub
-
-    Private Shared Function NewPlotWindow(ByVal mainForm As frmMain) As frmABVerifier
-        Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
-        Application.DoEvents()
-        Return DirectCast(mainForm.ActiveMdiChild, frmABVerifier)
     End Function
 
     <Fact>
@@ -130,29 +102,26 @@ Public Class DialogsTests
         provider.SetValue(Nothing, ctor.Invoke({New DESModel({1, 2, 3, 4, 5, 6, 7, 8}, {8, 7, 6, 5, 4, 3, 2, 1}), GetType(frmMain).Assembly, "Tester", "RALRILIA.KEY", "default", False}))
         Dim mainForm As frmMain = StartMain()
         Try
-            KeepingUserSettings(
-                Sub()
-                    Dim opened As Boolean = False
-                    Dim others As List(Of String) = AnswerForm(Of frmPreferences)(
-                        Sub(f)
-                            opened = True
-                            ' The path is typed, key by key, as the user does.
-                            Dim soundFile As TextBox = Member(Of TextBox)(f, "txtInvalidPointSoundFile")
-                            soundFile.Clear()
-                            For Each key As Char In "/tmp/Sounds/Invalid.wav"
-                                Invoke(soundFile, "WndProc", Message.Create(soundFile.Handle, &H102, New IntPtr(AscW(key)), IntPtr.Zero))
-                            Next
-                            f.BeginInvoke(New MethodInvoker(
-                                Sub()
-                                    Member(Of Button)(f, "btnOK").PerformClick()
-                                    If f.Visible Then f.DialogResult = DialogResult.Cancel
-                                End Sub))
-                        End Sub,
-                        Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsPreferrence").PerformClick())
-                    Assert.Empty(others)
-                    Assert.True(opened)
-                    Assert.Equal("/tmp/Sounds/Invalid.wav", Ralrilia.ABVerifier.My.Settings.InvalidPointSoundFile)
-                End Sub)
+            Dim opened As Boolean = False
+            Dim others As List(Of String) = AnswerForm(Of frmPreferences)(
+                Sub(f)
+                    opened = True
+                    ' The path is typed, key by key, as the user does.
+                    Dim soundFile As TextBox = Member(Of TextBox)(f, "txtInvalidPointSoundFile")
+                    soundFile.Clear()
+                    For Each key As Char In "/tmp/Sounds/Invalid.wav"
+                        Invoke(soundFile, "WndProc", Message.Create(soundFile.Handle, &H102, New IntPtr(AscW(key)), IntPtr.Zero))
+                    Next
+                    f.BeginInvoke(New MethodInvoker(
+                        Sub()
+                            Member(Of Button)(f, "btnOK").PerformClick()
+                            If f.Visible Then f.DialogResult = DialogResult.Cancel
+                        End Sub))
+                End Sub,
+                Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuToolsPreferrence").PerformClick())
+            Assert.Empty(others)
+            Assert.True(opened)
+            Assert.Equal("/tmp/Sounds/Invalid.wav", Ralrilia.ABVerifier.My.Settings.InvalidPointSoundFile)
         Finally
             provider.SetValue(Nothing, Nothing)
             mainForm.Dispose()
@@ -163,7 +132,7 @@ Public Class DialogsTests
     Public Sub AddSeriesRefusesAnEmptyNameAndSeriesPropertiesOpen()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim window As frmABVerifier = NewPlotWindow(mainForm)
+            Dim window As frmABVerifier = NewPlot(mainForm)
             Dim tabs As TabControl = Member(Of TabControl)(window, "PrimarySeriesTabControl")
             Dim pages As Integer = tabs.TabCount
             Dim stillOpen As Boolean = False
@@ -205,7 +174,7 @@ Public Class DialogsTests
     Public Sub GraphPropertiesOpenForALineAndMakeCircleDefaults()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim window As frmABVerifier = NewPlotWindow(mainForm)
+            Dim window As frmABVerifier = NewPlot(mainForm)
             Dim graph As ABGraphControl = Member(Of ABGraphControl)(window, "ABGraph")
             window.Document.PrimaryPlot.StakeDistance = 240
             window.RedrawPlot()
@@ -248,18 +217,15 @@ Public Class DialogsTests
             Assert.True(widths.Zip(widths.Skip(1), Function(a, b) a < b).All(Function(up) up), String.Join(",", widths))
 
             ' The circle: Make default saves its line settings.
-            KeepingUserSettings(
-                Sub()
-                    others = AnswerForm(Of frmProperties)(
-                        Sub(f)
-                            Member(Of CheckBox)(f, "chkDefault").Checked = True
-                            Member(Of ListBox)(f, "lstThickness").SelectedItem = ABLineBase.LineThickness.VeryThick
-                            Member(Of Button)(f, "btnAccept").PerformClick()
-                        End Sub,
-                        Sub() ClickTwice(graph, onCircle))
-                    Assert.Empty(others)
-                    Assert.Equal(6.0F, Ralrilia.ABVerifier.My.Settings.DefaultCircleLineThickness)
-                End Sub)
+            others = AnswerForm(Of frmProperties)(
+                Sub(f)
+                    Member(Of CheckBox)(f, "chkDefault").Checked = True
+                    Member(Of ListBox)(f, "lstThickness").SelectedItem = ABLineBase.LineThickness.VeryThick
+                    Member(Of Button)(f, "btnAccept").PerformClick()
+                End Sub,
+                Sub() ClickTwice(graph, onCircle))
+            Assert.Empty(others)
+            Assert.Equal(6.0F, Ralrilia.ABVerifier.My.Settings.DefaultCircleLineThickness)
         Finally
             mainForm.Dispose()
         End Try
@@ -275,7 +241,7 @@ Public Class DialogsTests
     Public Sub StrapCalculatorCountsAHiddenGrid()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim window As frmABVerifier = NewPlotWindow(mainForm)
+            Dim window As frmABVerifier = NewPlot(mainForm)
             window.Document.PrimaryPlot.StakeDistance = 240
             Dim corner As Func(Of Single, Single, ABPoint) =
                 Function(x, y)
@@ -312,7 +278,7 @@ Public Class DialogsTests
     Public Sub ViewLabelTickFollowsTheDocument()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim window As frmABVerifier = NewPlotWindow(mainForm)
+            Dim window As frmABVerifier = NewPlot(mainForm)
             Dim menuItem As ToolStripMenuItem = Member(Of ToolStripMenuItem)(mainForm, "mnuViewLabel")
             Dim button As ToolStripButton = Member(Of ToolStripButton)(mainForm, "btnLabel")
             Assert.Equal(window.Document.DrawLabel, menuItem.Checked)

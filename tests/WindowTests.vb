@@ -28,13 +28,6 @@ Public Class WindowTests
         AnswerDialog(CancelAny, show, True)
     End Sub
 
-    ''' <summary>File > New, returning the new plot window.</summary>
-    Private Shared Function NewPlot(ByVal mainForm As frmMain) As frmABVerifier
-        Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
-        Application.DoEvents()
-        Return DirectCast(mainForm.ActiveMdiChild, frmABVerifier)
-    End Function
-
     ''' <summary>
     ''' Saves a plot (stake 10'-0") whose primary and secondary Data Points series hold the given A/B
     ''' pairs (inches) and opens it as the recent-files list and the command line do, so the grids
