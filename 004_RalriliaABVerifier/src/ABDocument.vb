@@ -505,7 +505,7 @@ Friend NotInheritable Class ABDocument
                 Dim PointNodeList As XmlNodeList = SeriesNode.SelectNodes("Point")
 
                 Select Case PrimarySeriesIndex
-                    ' Built-in series keep the name, layer and pool flag set by the plot. Only the
+                    ' Built-in series keep the name and pool flag set by the plot. Only the
                     ' properties in the block below come from the file.
                     Case 0
                         Series = _PrimaryPlot.Series(0)
@@ -549,6 +549,11 @@ Friend NotInheritable Class ABDocument
                     Dim PrefixAttribute As XmlAttribute = SeriesNode.Attributes("Prefix")
                     If PrefixAttribute IsNot Nothing Then
                         .Prefix = PrefixAttribute.Value
+                    End If
+
+                    Dim LayerAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
+                    If LayerAttribute IsNot Nothing Then
+                        .SeriesLayer = LayerAttribute.Value
                     End If
 
                     Dim StartNumberAttribute As XmlAttribute = SeriesNode.Attributes("StartNumber")
@@ -608,7 +613,7 @@ Friend NotInheritable Class ABDocument
                 ' A break series already has its four fixed points in place. They are filled in
                 ' order rather than appended.
                 If Series.IsBreakSeries Then
-                    For I As Integer = 0 To Math.Max(PointNodeList.Count, 4) - 1
+                    For I As Integer = 0 To Math.Min(PointNodeList.Count, 4) - 1
                         LoadPoint(PointNodeList(I), Series(I))
                     Next
                 Else
@@ -661,8 +666,7 @@ Friend NotInheritable Class ABDocument
             End If
 
             ' The secondary plot has one built-in series, at index 0, and every later series is
-            ' added. Unlike the primary plot, Prefix is read only for added series here, and
-            ' Visible is not read.
+            ' added. Unlike the primary plot, Visible is not read here.
             Dim SecondarySeriesIndex As Integer = 0
 
             For Each SeriesNode As XmlNode In SecondaryPlotNode.SelectNodes("Series")
@@ -705,6 +709,16 @@ Friend NotInheritable Class ABDocument
 
                 'Set the series properties
                 With Series
+                    Dim PrefixAttribute As XmlAttribute = SeriesNode.Attributes("Prefix")
+                    If PrefixAttribute IsNot Nothing Then
+                        .Prefix = PrefixAttribute.Value
+                    End If
+
+                    Dim LayerAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
+                    If LayerAttribute IsNot Nothing Then
+                        .SeriesLayer = LayerAttribute.Value
+                    End If
+
                     Dim StartNumberAttribute As XmlAttribute = SeriesNode.Attributes("StartNumber")
                     If StartNumberAttribute IsNot Nothing Then
                         If Not Integer.TryParse(StartNumberAttribute.Value, .StartNumber) Then .StartNumber = 1
