@@ -514,9 +514,10 @@ Friend NotInheritable Class ABPoint
         End If
 
         ' Continuing the example: X = 0.6 * 60 = 36 and Y = sqrt(3600 - 1296) = 48. Both are
-        ' narrowed to Single, and Y is never negative here.
+        ' narrowed to Single, and Y is never negative here. On the stake line the narrowed X can
+        ' be a little larger than A in size, so the root's argument is held at 0 and Y is 0.
         _PlotCoordinates.X = CSng(SigmaXY * _A)
-        _PlotCoordinates.Y = CSng(Math.Sqrt((_A ^ 2) - (_PlotCoordinates.X ^ 2)))
+        _PlotCoordinates.Y = CSng(Math.Sqrt(Math.Max((_A ^ 2) - (_PlotCoordinates.X ^ 2), 0)))
 
         ' Transpose/flip the plot coordinates if it's a secondary plot
         If _Series.Plot.IsPrimaryPlot = False Then
