@@ -621,10 +621,10 @@ Partial Friend NotInheritable Class frmABVerifier
                     Dim ptX As PointF = CalculatePointX()
                     Dim ptY As PointF = CalculatePointY()
 
-                    ' This is the slope angle of the X-to-Y line in degrees. Atan keeps it within
-                    ' -90 to 90. When both points share an X value, the single-precision division
-                    ' gives infinity and the result is 90.
-                    Dim angleX As Double = Math.Atan(CDbl((ptY.Y - ptX.Y) / (ptY.X - ptX.X))) * 180.0 / Math.PI
+                    ' This is the direction of the X-to-Y line in degrees. Atan2 keeps the quadrant,
+                    ' so the secondary stake line points from X toward Y. FlipY negates the points' X
+                    ' before this matrix, so with FlipY the line is turned a further 180 degrees.
+                    Dim angleX As Double = Math.Atan2(CDbl(ptY.Y - ptX.Y), CDbl(ptY.X - ptX.X)) * 180.0 / Math.PI + CDbl(IIf(MyDocument.SecondaryPlot.FlipY = True, 180, 0))
                     Dim xformMatrix As New System.Drawing.Drawing2D.Matrix
                     ' Rotation is applied first and the translation to X is appended, so points
                     ' turn about the origin and are then moved. Swapping the order would also
