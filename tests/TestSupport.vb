@@ -12,6 +12,20 @@ Friend Module TestSupport
     Friend Function StartMain() As frmMain
         Main.CustomerTable = New dbCustomersDataTable()
         Dim mainForm As New frmMain()
+        ' Mono's ContextMenuStrip(IContainer) does not join the container, so a plot window does not
+        ' dispose its menus; the series menu's text box, once shown, then crashes the finalizer at
+        ' exit. The menus of every plot window are disposed with frmMain.
+        Dim plots As New List(Of Form)
+        AddHandler mainForm.MdiChildActivate, Sub()
+                                                  If mainForm.ActiveMdiChild IsNot Nothing AndAlso Not plots.Contains(mainForm.ActiveMdiChild) Then plots.Add(mainForm.ActiveMdiChild)
+                                              End Sub
+        AddHandler mainForm.Disposed, Sub()
+                                          For Each plot As Form In plots
+                                              For Each field As FieldInfo In plot.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+                                                  If GetType(ContextMenuStrip).IsAssignableFrom(field.FieldType) Then CType(field.GetValue(plot), ContextMenuStrip)?.Dispose()
+                                              Next
+                                          Next
+                                      End Sub
         ' frmMain opens each command-line argument as a plot; under the test runner those are the
         ' runner's own arguments, so the "unable to read" boxes are closed as they come.
         AnswerDialogs(DialogResult.OK, Sub() mainForm.Show())
