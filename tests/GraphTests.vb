@@ -86,23 +86,31 @@ Public Class GraphTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Two data points (A = B = 72" and 100"), added to the Data Points series as Insert Rows adds
+    ''' them (under Mono, Mono's DataGridView throws when a bound grid's new row is used).
+    ''' </summary>
+    Private Shared Function AddTwoDataPoints(ByVal doc As ABDocument) As ABPoint()
+        Dim series As ABSeries = doc.PrimaryPlot.Series(1)
+        doc.BeginInit()
+        Dim points() As ABPoint = {New ABPoint(series, Nothing), New ABPoint(series, Nothing)}
+        series.AddRange(points)
+        points(0).SetData(72, 72)
+        points(1).SetData(100, 100)
+        series.ResetPointNumbers()
+        doc.EndInit(False)
+        doc.SetDocumentDirty(True)
+        Return points
+    End Function
+
     <Fact>
     Public Sub LineAndLinearDimensionAreAddedByTwoClicks()
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
-            plot.Document.BeginInit()
-            Dim p1 As New ABPoint(series, Nothing)
-            Dim p2 As New ABPoint(series, Nothing)
-            series.AddRange({p1, p2})
-            p1.SetData(72, 72)
-            p2.SetData(100, 100)
-            series.ResetPointNumbers()
-            plot.Document.EndInit(False)
-            plot.Document.SetDocumentDirty(True)
+            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             ' Near the two points: the line snaps to them
             Member(Of ToolStripMenuItem)(mainForm, "mnuInsertLine").PerformClick()
@@ -134,18 +142,9 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
-            plot.Document.BeginInit()
-            Dim p1 As New ABPoint(series, Nothing)
-            Dim p2 As New ABPoint(series, Nothing)
-            series.AddRange({p1, p2})
-            p1.SetData(72, 72)
-            p2.SetData(100, 100)
-            series.ResetPointNumbers()
-            plot.Document.EndInit(False)
-            plot.Document.SetDocumentDirty(True)
+            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             Member(Of ToolStripMenuItem)(mainForm, "mnuInsertPerimeterDimension").PerformClick()
             Dim otherSeries As ABPoint = plot.Grid.Series(0)
@@ -180,18 +179,9 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            ' Two data points, added to the Data Points series as Insert Rows adds them
-            ' (under Mono, Mono's DataGridView throws when a bound grid's new row is used)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
-            plot.Document.BeginInit()
-            Dim p1 As New ABPoint(series, Nothing)
-            Dim p2 As New ABPoint(series, Nothing)
-            series.AddRange({p1, p2})
-            p1.SetData(72, 72)
-            p2.SetData(100, 100)
-            series.ResetPointNumbers()
-            plot.Document.EndInit(False)
-            plot.Document.SetDocumentDirty(True)
+            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             ' Dragged from below right to above left of the first point
             Dim location As Point = plot.ScreenOf(p1)
