@@ -15,6 +15,29 @@ Public Class BuildTests
     End Sub
 
     <Fact>
+    Public Sub TheRunningCopyOpensTheFileAnotherStartHandsIt()
+        Dim mainForm As frmMain = StartMain()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".abv")
+        Dim data As New NativeMethods.CopyData()
+        Dim message As IntPtr = Runtime.InteropServices.Marshal.AllocHGlobal(Runtime.InteropServices.Marshal.SizeOf(data))
+        Try
+            Assert.True(New ABDocument().Save(path))
+            ' WM_COPYDATA with "/OPEN:<path>", as Main sends it to the copy that runs already.
+            Dim text As String = "/open:" & path
+            data.lpData = Runtime.InteropServices.Marshal.StringToHGlobalAuto(text)
+            data.cbData = text.Length * Runtime.InteropServices.Marshal.SystemDefaultCharSize
+            Runtime.InteropServices.Marshal.StructureToPtr(data, message, False)
+            Invoke(mainForm, "WndProc", System.Windows.Forms.Message.Create(mainForm.Handle, 74, IntPtr.Zero, message))
+            Assert.Equal(path, DirectCast(Assert.Single(mainForm.MdiChildren), frmABVerifier).FilePath)
+        Finally
+            Runtime.InteropServices.Marshal.FreeHGlobal(data.lpData)
+            Runtime.InteropServices.Marshal.FreeHGlobal(message)
+            IO.File.Delete(path)
+            mainForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FileNewOpensNumberedWindowsThatTheWindowsMenuListsAndClosesAll()
         Dim mainForm As frmMain = StartMain()
         Try
