@@ -86,10 +86,8 @@ Public Class PrintTests
     ''' primary and secondary "Data Points" series, added as the grid's new row adds them.
     ''' </summary>
     Private Shared Function NewPlotWithTwoSeries(ByVal mainForm As frmMain) As ABDocument
-        Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
-        Application.DoEvents()
-        Dim child As frmABVerifier = CType(mainForm.MdiChildren(0), frmABVerifier)
-        Dim doc As ABDocument = Member(Of ABDocument)(child, "MyDocument")
+        Dim child As frmABVerifier = NewPlot(mainForm)
+        Dim doc As ABDocument = child.Document
 
         Dim feet As Control = Member(Of Control)(Member(Of Control)(child, "txtABDistance1"), "txtFtPart")
         Invoke(feet, "OnKeyPress", New KeyPressEventArgs("2"c))
