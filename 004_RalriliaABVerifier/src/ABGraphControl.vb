@@ -888,7 +888,8 @@ Friend NotInheritable Class ABGraphControl
             Dim SnapArea As New RectangleF(e.X - SnapSize, e.Y - SnapSize, SnapSize * 2, SnapSize * 2)
             Dim SnapPoint As ABPoint = Nothing
 
-            For Each p As ABPoint In Me._AllPointList
+            Dim StakePoints() As ABPoint = {Me._PointA, Me._PointB, Me._PointX, Me._PointY}
+            For Each p As ABPoint In Me._AllPointList.Concat(StakePoints.Where(Function(s) s IsNot Nothing AndAlso s.IsValid))
                 If Not p.IsScreenCoordinateDefined Then
                     p.CalculateScreenCoordinates(Me._TransformMatrix)
                 End If
@@ -897,19 +898,6 @@ Friend NotInheritable Class ABGraphControl
                     Exit For
                 End If
             Next
-
-            If SnapPoint Is Nothing Then
-                For Each p As ABPoint In New ABPoint() {Me._PointA, Me._PointB, Me._PointX, Me._PointY}
-                    If p Is Nothing OrElse Not p.IsValid Then Continue For
-                    If Not p.IsScreenCoordinateDefined Then
-                        p.CalculateScreenCoordinates(Me._TransformMatrix)
-                    End If
-                    If p.GetSnapPoint(SnapArea) IsNot Nothing Then
-                        SnapPoint = p
-                        Exit For
-                    End If
-                Next
-            End If
 
             If SnapPoint Is Nothing Then
                 For Each objDrawingEntity As IABObject In Me._Document.DrawingObjectList
