@@ -98,8 +98,7 @@ Public Class DialogsTests
         ' The registration page reads the provider Main keeps once the licence check passed; this
         ' one has the test's own model.
         Dim provider As FieldInfo = GetType(Main).GetField("MyProvider", BindingFlags.Static Or BindingFlags.NonPublic)
-        Dim ctor As ConstructorInfo = GetType(SecurityProvider).GetConstructors(BindingFlags.Instance Or BindingFlags.NonPublic).Single(Function(c) c.GetParameters().Length = 6)
-        provider.SetValue(Nothing, ctor.Invoke({New DESModel({1, 2, 3, 4, 5, 6, 7, 8}, {8, 7, 6, 5, 4, 3, 2, 1}), GetType(frmMain).Assembly, "Tester", "RALRILIA.KEY", "default", False}))
+        provider.SetValue(Nothing, NewProvider(New DESModel({1, 2, 3, 4, 5, 6, 7, 8}, {8, 7, 6, 5, 4, 3, 2, 1})))
         Dim mainForm As frmMain = StartMain()
         Try
             Dim opened As Boolean = False

@@ -108,7 +108,6 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
             Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
             Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
@@ -179,7 +178,6 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
             Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
             Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 

@@ -8,16 +8,6 @@ Public Class SecurityTests
     Private Shared ReadOnly TestIV() As Byte = {&H5A, &H17, &HC3, &H88, &H2E, &H91, &H4D, &H70}
     Private Shared ReadOnly TestKey() As Byte = {&H3C, &H91, &H5E, &H27, &HA4, &H6B, &HD8, &H1F}
 
-    ''' <summary>
-    ''' A provider as Main makes it (AB Verifier's program id, this user, RALRILIA.KEY), with the given
-    ''' model. The public constructor takes the program id from its caller, the test assembly, which
-    ''' has none, so the private constructor it calls is given the program's own assembly.
-    ''' </summary>
-    Private Shared Function NewProvider(ByVal Model As IQuadaNixModel) As SecurityProvider
-        Dim ctor As ConstructorInfo = GetType(SecurityProvider).GetConstructors(BindingFlags.Instance Or BindingFlags.NonPublic).Single(Function(c) c.GetParameters().Length = 6)
-        Return CType(ctor.Invoke(New Object() {Model, GetType(frmMain).Assembly, SecurityUtilities.GetCurrentUserName(), "RALRILIA.KEY", "default", False}), SecurityProvider)
-    End Function
-
     <Fact>
     Public Sub CheckSerialKeyTellsWhatIsWrongWithAKey()
         Dim model As New DESModel(TestIV, TestKey)

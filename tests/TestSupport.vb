@@ -1,5 +1,6 @@
 Imports System.Reflection
 Imports Ralrilia.ABVerifier
+Imports Ralrilia.Security
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -86,5 +87,15 @@ Friend Module TestSupport
     Friend Sub AnswerDialogs(ByVal result As DialogResult, ByVal show As Action)
         AnswerDialog(Sub(f) f.DialogResult = result, show, True)
     End Sub
+
+    ''' <summary>
+    ''' A provider as Main makes it (AB Verifier's program id, this user, RALRILIA.KEY), with the given
+    ''' model. The public constructor takes the program id from its caller, the test assembly, which
+    ''' has none, so the private constructor it calls is given the program's own assembly.
+    ''' </summary>
+    Friend Function NewProvider(ByVal Model As IQuadaNixModel) As SecurityProvider
+        Dim ctor As ConstructorInfo = GetType(SecurityProvider).GetConstructors(BindingFlags.Instance Or BindingFlags.NonPublic).Single(Function(c) c.GetParameters().Length = 6)
+        Return CType(ctor.Invoke(New Object() {Model, GetType(frmMain).Assembly, SecurityUtilities.GetCurrentUserName(), "RALRILIA.KEY", "default", False}), SecurityProvider)
+    End Function
 
 End Module
