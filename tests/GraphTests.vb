@@ -56,18 +56,21 @@ Public Class GraphTests
         ' A (ft, in) and B (ft, in) typed in the first two rows of the break points grid
         Dim tabs As TabControl = Member(Of TabControl)(result.Child, "PrimarySeriesTabControl")
         result.Grid = tabs.TabPages.Cast(Of TabPage)().Select(Function(p) TryCast(p.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso g.Series.IsBreakSeries)
-        Dim values As String()() = {New String() {"7", "6", "12", "6"}, New String() {"12", "6", "7", "6"}}
-        For row As Integer = 0 To 1
-            For column As Integer = 1 To 4
-                result.Grid.CurrentCell = result.Grid.Rows(row).Cells(column)
-                result.Grid.BeginEdit(True)
-                result.Grid.EditingControl.Text = values(row)(column - 1)
-                result.Grid.EndEdit()
-            Next
-        Next
+        TypeRow(result.Grid, 0, "7", "6", "12", "6")
+        TypeRow(result.Grid, 1, "12", "6", "7", "6")
         Application.DoEvents()
         Return result
     End Function
+
+    ''' <summary>Types A (ft, in) and B (ft, in) into a grid row.</summary>
+    Private Shared Sub TypeRow(ByVal grid As ABGridControl, ByVal row As Integer, ParamArray values() As String)
+        For column As Integer = 1 To 4
+            grid.CurrentCell = grid.Rows(row).Cells(column)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = values(column - 1)
+            grid.EndEdit()
+        Next
+    End Sub
 
     <Fact>
     Public Sub FocusingTheGraphDoesNotThrow()
@@ -86,21 +89,13 @@ Public Class GraphTests
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Two data points (A = B = 72" and 100"), added to the Data Points series as Insert Rows adds
-    ''' them (under Mono, Mono's DataGridView throws when a bound grid's new row is used).
-    ''' </summary>
-    Private Shared Function AddTwoDataPoints(ByVal doc As ABDocument) As ABPoint()
-        Dim series As ABSeries = doc.PrimaryPlot.Series(1)
-        doc.BeginInit()
-        Dim points() As ABPoint = {New ABPoint(series, Nothing), New ABPoint(series, Nothing)}
-        series.AddRange(points)
-        points(0).SetData(72, 72)
-        points(1).SetData(100, 100)
-        series.ResetPointNumbers()
-        doc.EndInit(False)
-        doc.SetDocumentDirty(True)
-        Return points
+    ''' <summary>Two data points (A = B = 72" and 100") typed into the new row of the Data Points grid.</summary>
+    Private Shared Function AddTwoDataPoints(ByVal plot As Plot) As ABPoint()
+        Dim tabs As TabControl = Member(Of TabControl)(plot.Child, "PrimarySeriesTabControl")
+        Dim grid As ABGridControl = tabs.TabPages.Cast(Of TabPage)().Select(Function(p) TryCast(p.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso Not g.Series.IsBreakSeries)
+        TypeRow(grid, grid.NewRowIndex, "6", "0", "6", "0")
+        TypeRow(grid, grid.NewRowIndex, "8", "4", "8", "4")
+        Return grid.Series.ToArray()
     End Function
 
     <Fact>
@@ -108,7 +103,7 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim points() As ABPoint = AddTwoDataPoints(plot)
             Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             ' Near the two points: the line snaps to them
@@ -142,7 +137,7 @@ Public Class GraphTests
         Try
             Dim plot As Plot = OpenPlot(mainForm)
             Dim series As ABSeries = plot.Document.PrimaryPlot.Series(1)
-            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim points() As ABPoint = AddTwoDataPoints(plot)
             Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             Member(Of ToolStripMenuItem)(mainForm, "mnuInsertPerimeterDimension").PerformClick()
@@ -178,7 +173,7 @@ Public Class GraphTests
         Dim mainForm As frmMain = StartMain()
         Try
             Dim plot As Plot = OpenPlot(mainForm)
-            Dim points() As ABPoint = AddTwoDataPoints(plot.Document)
+            Dim points() As ABPoint = AddTwoDataPoints(plot)
             Dim p1 As ABPoint = points(0), p2 As ABPoint = points(1)
 
             ' Dragged from below right to above left of the first point

@@ -191,18 +191,18 @@ Public Class ModelTests
         Return tabs.TabPages.Cast(Of TabPage)().Select(Function(t) TryCast(t.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso g.Series Is series)
     End Function
 
-    ''' <summary>
-    ''' Enters a row in the series grid: the point the grid's AddingNew handler makes is added to the series
-    ''' and its A and B (inches) are set, as the grid's binding does.
-    ''' </summary>
+    ''' <summary>Types a row's A and B (inches) into the new row of the series grid, in feet and inches.</summary>
     Private Shared Function EnterPoint(ByVal plot As frmABVerifier, ByVal series As ABSeries, ByVal a As Double, ByVal b As Double) As ABPoint
-        Dim e As New AddingNewEventArgs()
-        Invoke(SeriesGrid(plot, series), "BindingSource_AddingNew", Nothing, e)
-        Dim point As ABPoint = CType(e.NewObject, ABPoint)
-        series.Add(point)
-        point.A = a
-        point.B = b
-        Return point
+        Dim grid As ABGridControl = SeriesGrid(plot, series)
+        Dim row As Integer = grid.NewRowIndex
+        Dim values() As Double = {Math.Floor(a / 12), a Mod 12, Math.Floor(b / 12), b Mod 12}
+        For column As Integer = 1 To 4
+            grid.CurrentCell = grid.Rows(row).Cells(column)
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = values(column - 1).ToString()
+            grid.EndEdit()
+        Next
+        Return series.Last()
     End Function
 
     ''' <summary>Clicks an item of the context menu of the series' tab.</summary>

@@ -31,7 +31,7 @@ Public Class WindowTests
     ''' <summary>
     ''' Saves a plot (stake 10'-0") whose primary and secondary Data Points series hold the given A/B
     ''' pairs (inches) and opens it as the recent-files list and the command line do, so the grids
-    ''' start with rows. (Mono's DataGridView cannot add the first row of an empty bound grid.)
+    ''' start with rows.
     ''' </summary>
     Private Shared Function OpenPlot(ByVal mainForm As frmMain, ParamArray ab() As Double) As frmABVerifier
         Dim doc As New ABDocument()
@@ -116,16 +116,23 @@ Public Class WindowTests
     Public Sub TypingABInTheDataPointsGridComputesThePoints()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim plot As frmABVerifier = OpenPlot(mainForm, 0, 0, 0, 0)
+            Dim plot As frmABVerifier = NewPlot(mainForm)
+            TypeFeet(Member(Of Control)(plot, "txtABDistance1"), "10")
             ' The series page the plot opens on is the one shown, not the "+" page behind it.
+            Member(Of TabControl)(plot, "MainTabControl").SelectedTab = Member(Of TabPage)(plot, "tabPrimaryPlot")
             Dim tabs As TabControl = Member(Of TabControl)(plot, "PrimarySeriesTabControl")
             Assert.Equal({False, True, False}, tabs.TabPages.Cast(Of TabPage)().Select(Function(p) p.Visible))
             Dim grid As ABGridControl = DataPointsGrid(plot)
-            ' 10'-0" stake: A 7'-6", B 12'-6" lies above stake A; swapped, above stake B.
+            ' Each point is typed into the empty new row. 10'-0" stake: A 7'-6", B 12'-6" lies above
+            ' stake A; swapped, above stake B.
             TypeCell(grid, 0, 1, "7") : TypeCell(grid, 0, 2, "6") : TypeCell(grid, 0, 3, "12") : TypeCell(grid, 0, 4, "6")
             TypeCell(grid, 1, 1, "12") : TypeCell(grid, 1, 2, "6") : TypeCell(grid, 1, 3, "7") : TypeCell(grid, 1, 4, "6")
+            ' Entering and leaving the new row adds no point.
+            grid.CurrentCell = grid.Rows(2).Cells(1)
+            grid.CurrentCell = grid.Rows(0).Cells(1)
             Dim pts As ABSeries = plot.Document.PrimaryPlot.Series(1)
-            Assert.Equal({0.0F, 90.0F, 120.0F, 90.0F}, {pts(0).PlotX, pts(0).PlotY, pts(1).PlotX, pts(1).PlotY})
+            Assert.Equal(3, grid.RowCount)
+            Assert.Equal({0.0F, 90.0F, 120.0F, 90.0F}, pts.SelectMany(Function(p) {p.PlotX, p.PlotY}))
             Assert.True(plot.IsDirty)
         Finally
             mainForm.Dispose()

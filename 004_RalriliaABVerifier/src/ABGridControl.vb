@@ -36,6 +36,7 @@ Friend NotInheritable Class ABGridControl
 
     Private _HasFocus As Boolean
     Private _LastRowIndex As Integer
+    Private Shared ReadOnly _IsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private _SelectedPointList As List(Of ABPoint)
 
     Public ReadOnly Property Series() As ABSeries
@@ -459,6 +460,26 @@ Friend NotInheritable Class ABGridControl
 
         MyBase.OnKeyUp(e)
     End Sub
+
+    Protected Overrides Sub OnUserAddedRow(ByVal e As System.Windows.Forms.DataGridViewRowEventArgs)
+        ' Mono's grid adds the new row's item here as soon as the current cell enters the new row,
+        ' and then throws on the next EndEdit; on Mono the item is added in BeginEdit instead.
+        If (Not _IsMono) Then
+            MyBase.OnUserAddedRow(e)
+        End If
+    End Sub
+
+    Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+        ' On Mono, editing in the new row first adds its point, then edits the same column of
+        ' the row that now holds it.
+        If (_IsMono AndAlso Me.CurrentRow IsNot Nothing AndAlso Me.CurrentRow.IsNewRow) Then
+            Dim ColumnIndex As Integer = Me.CurrentCell.ColumnIndex
+            BindingSource.AddNew()
+            Me.CurrentCell = Me.Rows(Me.NewRowIndex - 1).Cells(ColumnIndex)
+        End If
+
+        Return (MyBase.BeginEdit(selectAll))
+    End Function
 
     Protected Overrides Sub SetSelectedCellCore(ByVal columnIndex As Integer, ByVal rowIndex As Integer, ByVal selected As Boolean)
         'Prevent this control from selecting the marker column
