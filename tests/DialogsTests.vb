@@ -83,6 +83,13 @@ Public Class DialogsTests
             AnswerDialog(DialogResult.OK, Sub() Invoke(box, "OnValidating", refuse))
             Assert.True(refuse.Cancel)
             Assert.Equal(63.5, box.Value)
+
+            ' Past its Maximum, a typed length rolls back to the last one.
+            box.Maximum = 120
+            Invoke(box, "OnKeyPress", New KeyPressEventArgs("1"c))
+            box.Text = "144"
+            Invoke(box, "OnValidating", New CancelEventArgs())
+            Assert.Equal(63.5, box.Value)
         End Using
 
         Using combo As New Ralrilia.Controls.LengthTextBox.ComboNumberBox()

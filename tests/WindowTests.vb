@@ -291,10 +291,11 @@ Public Class WindowTests
     Public Sub ATypedLengthOverridesTheComputedOneUntilZeroIsTyped()
         Dim mainForm As frmMain = StartMain()
         Try
-            Dim plot As frmABVerifier = OpenPlot(mainForm, 90, 150, 150, 90, 120, 120)
+            ' A 120" x 70" rectangle: the box, measured on the screen, is rounded to the nearest quarter inch.
+            Dim plot As frmABVerifier = OpenPlot(mainForm, 90, 150, 150, 90, 200, 160, 160, 200)
             Application.DoEvents()
             Dim length1 As Control = Member(Of Control)(plot, "txtLength1")
-            Assert.Equal(120.0, Member(Of Double)(length1, "Value"))
+            Assert.Equal({120.0, 70.0}, {Member(Of Double)(length1, "Value"), Member(Of Double)(Member(Of Control)(plot, "txtWidth1"), "Value")})
             TypeFeet(length1, "25")
             Assert.True(plot.Document.LengthOverride)
             Assert.Equal(762.0, Member(Of Double)(Member(Of Control)(plot, "txtLength2"), "Value"), 6)

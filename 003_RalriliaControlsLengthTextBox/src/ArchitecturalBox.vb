@@ -27,6 +27,7 @@ Public NotInheritable Class ArchitecturalBox
         ' With this False, the default Maximum of 9999 is itself out of range.
         _AcceptsMaxValue = False
         _ActiveBackColor = Color.MistyRose
+        _OutOfRangeBehavior = OutOfRangeBehaviorType.RollBackPreviousValue
     End Sub
 
     <Description("Set the text to show an empty string if the value is zero."),

@@ -571,22 +571,23 @@ Friend NotInheritable Class ABGraphControl
     End Sub
 
     ''' <summary>
-    ''' Moves the fractional part to a quarter step. A fraction above 0 and below 0.375 becomes .25,
-    ''' below 0.625 becomes .5, below 0.875 becomes .75, and anything higher goes up to the next
-    ''' whole number. Worked examples: 3.1 gives 3.25, 3.6 gives 3.5, 3.9 gives 4, and a whole
-    ''' number stays as it is. Negative values work from the floor, so -0.1 gives 0.
+    ''' Moves the fractional part to the nearest quarter step. A fraction below 0.125 goes down to
+    ''' the whole number, below 0.375 becomes .25, below 0.625 becomes .5, below 0.875 becomes .75,
+    ''' and anything higher goes up to the next whole number. Worked examples: 3.1 gives 3, 3.2
+    ''' gives 3.25, 3.6 gives 3.5, 3.9 gives 4, and a whole number stays as it is. Negative values
+    ''' work from the floor, so -0.1 gives 0.
     ''' </summary>
     Private Shared Function RoundToNearestQuarter(ByVal value As Double) As Double
         Dim fraction As Double
         Dim wholePart As Double = Math.Floor(value)
         fraction = value - wholePart
 
-        If fraction > 0 AndAlso fraction < 0.375 Then Return wholePart + 0.25
+        If fraction >= 0.125 AndAlso fraction < 0.375 Then Return wholePart + 0.25
         If fraction >= 0.375 AndAlso fraction < 0.625 Then Return wholePart + 0.5
         If fraction >= 0.625 AndAlso fraction < 0.875 Then Return wholePart + 0.75
         If fraction >= 0.875 AndAlso fraction < 1 Then Return wholePart + 1
 
-        Return value
+        Return wholePart
     End Function
 
 #End Region
@@ -1035,8 +1036,8 @@ Friend NotInheritable Class ABGraphControl
             Dim DeselectPreviousObjects As Boolean
             DeselectPreviousObjects = False
 
-            ' With Shift the current selection stays, and drawing entities already in it are not
-            ' added twice. Without Shift it is replaced.
+            ' With Shift the current selection stays, and points and drawing entities already in it
+            ' are not added twice. Without Shift it is replaced.
             If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
                 'If we hold down the shift key then add to selection list
                 DeselectPreviousObjects = True
@@ -1054,7 +1055,7 @@ Friend NotInheritable Class ABGraphControl
                         If Not p.IsScreenCoordinateDefined Then
                             p.CalculateScreenCoordinates(Me._TransformMatrix)
                         End If
-                        If p.IsWithinBox(Me._SelectionBox) Then
+                        If p.IsWithinBox(Me._SelectionBox) AndAlso (DeselectPreviousObjects = False OrElse Not Me._SelectedObjects.Contains(p)) Then
                             Me._SelectedObjects.Add(p)
                         End If
                     End If
