@@ -168,6 +168,26 @@ Public Class GraphTests
         End Try
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As IntPtr) As Byte
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As Integer, ByVal isPress As Boolean, ByVal delay As IntPtr) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+
+    ''' <summary>
+    ''' Presses or releases Shift on the X display, as a user does (Mono's Control.ModifierKeys follows the key
+    ''' events the program gets), and waits until the program has it.
+    ''' </summary>
+    Private Shared Sub HoldShift(ByVal down As Boolean)
+        Dim display As IntPtr = XOpenDisplay(IntPtr.Zero)
+        XTestFakeKeyEvent(display, XKeysymToKeycode(display, New IntPtr(&HFFE1)), down, IntPtr.Zero)
+        XCloseDisplay(display)
+        Dim until As Date = Date.Now.AddSeconds(5)
+        Do While (Control.ModifierKeys = Keys.Shift) <> down AndAlso Date.Now < until
+            Application.DoEvents()
+        Loop
+        Assert.Equal(down, Control.ModifierKeys = Keys.Shift)
+    End Sub
+
     <Fact>
     Public Sub BoxSelectionSelectsThePointsInside()
         Dim mainForm As frmMain = StartMain()
@@ -185,6 +205,20 @@ Public Class GraphTests
 
             Assert.Contains(p1, plot.Graph.SelectedObjects)
             Assert.DoesNotContain(p2, plot.Graph.SelectedObjects)
+
+            ' With Shift held, a box over both adds the second and not the first again
+            Dim box As Rectangle = Rectangle.Union(New Rectangle(plot.ScreenOf(p1), Size.Empty), New Rectangle(plot.ScreenOf(p2), Size.Empty))
+            box.Inflate(30, 30)
+            HoldShift(True)
+            Try
+                plot.Mouse("OnMouseDown", MouseButtons.Left, box.Location)
+                plot.Mouse("OnMouseMove", MouseButtons.Left, Point.Add(box.Location, New Size(5, 5)))
+                plot.Mouse("OnMouseMove", MouseButtons.Left, Point.Add(box.Location, box.Size))
+                plot.Mouse("OnMouseUp", MouseButtons.Left, Point.Add(box.Location, box.Size))
+            Finally
+                HoldShift(False)
+            End Try
+            Assert.Equal({p1, p2}, plot.Graph.SelectedObjects.OfType(Of ABPoint)().OrderBy(Function(p) p.Label))
         Finally
             mainForm.Dispose()
         End Try
