@@ -140,6 +140,24 @@ Public Class WindowTests
     End Sub
 
     <Fact>
+    Public Sub AnOpenedPlotIsDrawnOnTheScreen()
+        Dim mainForm As frmMain = StartMain()
+        Try
+            Dim graph As Control = Member(Of Control)(OpenPlot(mainForm, 90, 150, 150, 90), "ABGraph")
+            Application.DoEvents()
+            Dim area As Rectangle = graph.RectangleToScreen(graph.ClientRectangle)
+            Using shot As New Bitmap(area.Width, area.Height)
+                Using g As Graphics = Graphics.FromImage(shot)
+                    g.CopyFromScreen(area.Location, Point.Empty, area.Size)
+                End Using
+                Assert.True(Enumerable.Range(0, area.Width).Any(Function(x) Enumerable.Range(0, area.Height).Any(Function(y) shot.GetPixel(x, y).ToArgb() <> Color.Black.ToArgb())), "the graph is all black")
+            End Using
+        Finally
+            mainForm.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NotesAreSavedBySaveAsAndOpenedAgain()
         Dim mainForm As frmMain = StartMain()
         Dim path As String = TempPlotPath()

@@ -683,6 +683,9 @@ Friend NotInheritable Class ABGraphControl
         End If
         e.Graphics.SetClip(e.ClipRectangle)
         Me.DrawToScreen(e.Graphics)
+        ' Mono copies its double buffer to the window before it disposes this Graphics, so the
+        ' buffer's drawing is flushed here or only the background arrives.
+        e.Graphics.Flush()
     End Sub
 
     ''' <summary>
