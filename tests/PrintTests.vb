@@ -79,6 +79,45 @@ Public Class PrintTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PreviewTwiceThenPrintGivesThePagesAndAPdf()
+        ' CUPS-PDF writes into the PDF folder of the user's own home.
+        Dim home As String = IO.File.ReadLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(f) f(0) = Environment.UserName)(5)
+        Dim folder As New IO.DirectoryInfo(IO.Path.Combine(home, "PDF"))
+        Dim started As Date = Date.Now.AddSeconds(-1)
+        Dim mainForm As frmMain = StartMain()
+        Try
+            Dim doc As ABDocument = NewPlotWithTwoSeries(mainForm)
+            Dim pages, previewed As Integer
+            AddHandler doc.PrintDocument.PrintPage, Sub() pages += 1
+            AnswerDialog(Sub(f) f.Close(), Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuFilePrintPreview").PerformClick())
+            Assert.Equal(4, pages)
+
+            ' File > Print: Preview (closed), then Print.
+            pages = 0
+            AnswerDialog(Sub(f)
+                             If TypeOf f Is frmPrint Then
+                                 f.BeginInvoke(New Action(Sub()
+                                                              Member(Of Button)(f, "btnPreview").PerformClick()
+                                                              previewed = pages
+                                                              Member(Of Button)(f, "btnPrint").PerformClick()
+                                                          End Sub))
+                             Else
+                                 f.Close()
+                             End If
+                         End Sub, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuFilePrint").PerformClick(), True)
+            Assert.Equal({4, 8}, {previewed, pages})
+            Dim waited As Date = Date.Now.AddSeconds(30)
+            Do Until (folder.Exists AndAlso folder.GetFiles("*.pdf").Any(Function(f) f.LastWriteTime >= started)) OrElse Date.Now > waited
+                Threading.Thread.Sleep(200)
+                folder.Refresh()
+            Loop
+            Assert.True(folder.GetFiles("*.pdf").Any(Function(f) f.LastWriteTime >= started), "no PDF from the printer")
+        Finally
+            mainForm.Dispose()
+        End Try
+    End Sub
+
 #Region " Helpers "
 
     ''' <summary>

@@ -341,7 +341,10 @@ Partial Friend NotInheritable Class frmABVerifier
         Dim pp As New PrintPreviewDialog
         pp.Document = MyDocument.PrintDocument
         pp.WindowState = FormWindowState.Maximized
+        ' Mono's preview leaves its own controller in the document; the one before it is put back.
+        Dim controller As Printing.PrintController = MyDocument.PrintDocument.PrintController
         pp.ShowDialog(Me)
+        MyDocument.PrintDocument.PrintController = controller
     End Sub
 
     Private Sub ShowPrintWindow(ByVal f As frmPrint)

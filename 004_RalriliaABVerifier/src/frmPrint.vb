@@ -383,7 +383,10 @@ Partial Friend NotInheritable Class frmPrint
 			Dim pdlg As New PrintPreviewDialog
 			pdlg.Document = _Document.PrintDocument
 			pdlg.WindowState = FormWindowState.Maximized
+			' Mono's preview leaves its own controller in the document; the one before it is put back.
+			Dim controller As PrintController = _Document.PrintDocument.PrintController
 			pdlg.ShowDialog(Me)
+			_Document.PrintDocument.PrintController = controller
 
 			If _DocumentPrintedFromPreviewWindow Then
 
