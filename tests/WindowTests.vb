@@ -143,6 +143,8 @@ Public Class WindowTests
     Public Sub AnOpenedPlotIsDrawnOnTheScreen()
         Dim mainForm As frmMain = StartMain()
         Try
+            ' Each new main window starts further down and right; this one is put fully on the screen.
+            mainForm.Location = Point.Empty
             Dim graph As Control = Member(Of Control)(OpenPlot(mainForm, 90, 150, 150, 90), "ABGraph")
             Application.DoEvents()
             Dim area As Rectangle = graph.RectangleToScreen(graph.ClientRectangle)
