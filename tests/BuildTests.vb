@@ -55,6 +55,11 @@ Public Class BuildTests
             Application.DoEvents()
             Assert.Empty(mainForm.MdiChildren)
             Assert.False(windowsMenu.DropDownItems.OfType(Of ToolStripMenuItem)().Any(Function(i) TypeOf i.Tag Is frmABVerifier))
+            ' With no window left the document items are off, and File > New turns them on again.
+            Dim saveAs As ToolStripMenuItem = Member(Of ToolStripMenuItem)(mainForm, "mnuFileSaveAs")
+            Assert.False(saveAs.Enabled)
+            NewPlot(mainForm)
+            Assert.True(saveAs.Enabled)
         Finally
             mainForm.Dispose()
         End Try

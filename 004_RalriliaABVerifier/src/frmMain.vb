@@ -391,6 +391,10 @@ Friend NotInheritable Class frmMain
         ' means child entries remain. For example, with two children the count drops from 8 to 7
         ' on one close, and the separator stays visible.
         Me.mnuWindowsSeparator.Visible = Me.mnuWindows.DropDownItems.Count > 6
+
+        ' Mono raises no MdiChildActivate when the last child closes, and lists no child here
+        ' already (.NET still lists the closing one and raises the event itself).
+        If Me.MdiChildren.Length = 0 Then frmMain_MdiChildActivate(Me, EventArgs.Empty)
     End Sub
 
     Private Sub frmABVerifier_TextChanged(ByVal sender As Object, ByVal e As EventArgs)
