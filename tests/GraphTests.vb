@@ -54,23 +54,12 @@ Public Class GraphTests
         Invoke(box, "OnValidating", New CancelEventArgs())
 
         ' A (ft, in) and B (ft, in) typed in the first two rows of the break points grid
-        Dim tabs As TabControl = Member(Of TabControl)(result.Child, "PrimarySeriesTabControl")
-        result.Grid = tabs.TabPages.Cast(Of TabPage)().Select(Function(p) TryCast(p.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso g.Series.IsBreakSeries)
+        result.Grid = SeriesGrid(result.Child, result.Document.PrimaryPlot.Series(0))
         TypeRow(result.Grid, 0, "7", "6", "12", "6")
         TypeRow(result.Grid, 1, "12", "6", "7", "6")
         Application.DoEvents()
         Return result
     End Function
-
-    ''' <summary>Types A (ft, in) and B (ft, in) into a grid row.</summary>
-    Private Shared Sub TypeRow(ByVal grid As ABGridControl, ByVal row As Integer, ParamArray values() As String)
-        For column As Integer = 1 To 4
-            grid.CurrentCell = grid.Rows(row).Cells(column)
-            grid.BeginEdit(True)
-            grid.EditingControl.Text = values(column - 1)
-            grid.EndEdit()
-        Next
-    End Sub
 
     <Fact>
     Public Sub FocusingTheGraphDoesNotThrow()
@@ -91,8 +80,7 @@ Public Class GraphTests
 
     ''' <summary>Two data points (A = B = 72" and 100") typed into the new row of the Data Points grid.</summary>
     Private Shared Function AddTwoDataPoints(ByVal plot As Plot) As ABPoint()
-        Dim tabs As TabControl = Member(Of TabControl)(plot.Child, "PrimarySeriesTabControl")
-        Dim grid As ABGridControl = tabs.TabPages.Cast(Of TabPage)().Select(Function(p) TryCast(p.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso Not g.Series.IsBreakSeries)
+        Dim grid As ABGridControl = SeriesGrid(plot.Child, plot.Document.PrimaryPlot.Series(1))
         TypeRow(grid, grid.NewRowIndex, "6", "0", "6", "0")
         TypeRow(grid, grid.NewRowIndex, "8", "4", "8", "4")
         Return grid.Series.ToArray()

@@ -157,13 +157,6 @@ Public Class ModelTests
     End Sub
 
 #Region "Helpers"
-    ''' <summary>File > New; returns the new plot window.</summary>
-    Private Shared Function NewPlot(ByVal mainForm As frmMain) As frmABVerifier
-        Member(Of ToolStripMenuItem)(mainForm, "mnuFileNew").PerformClick()
-        Application.DoEvents()
-        Return CType(mainForm.ActiveMdiChild, frmABVerifier)
-    End Function
-
     ''' <summary>Types a length in inches into one of the plot window's length boxes and leaves it.</summary>
     Private Shared Sub TypeLength(ByVal plot As frmABVerifier, ByVal boxName As String, ByVal inches As Double)
         Dim box As NumberBox = Member(Of NumberBox)(Member(Of ComboNumberBox)(plot, boxName), "txtInPart")
@@ -185,23 +178,10 @@ Public Class ModelTests
         Return plot.Document.SecondaryPlot
     End Function
 
-    ''' <summary>The grid on the plot window's tab for the series.</summary>
-    Private Shared Function SeriesGrid(ByVal plot As frmABVerifier, ByVal series As ABSeries) As ABGridControl
-        Dim tabs As TabControl = Member(Of TabControl)(plot, If(series.Plot.IsPrimaryPlot, "PrimarySeriesTabControl", "SecondarySeriesTabControl"))
-        Return tabs.TabPages.Cast(Of TabPage)().Select(Function(t) TryCast(t.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso g.Series Is series)
-    End Function
-
     ''' <summary>Types a row's A and B (inches) into the new row of the series grid, in feet and inches.</summary>
     Private Shared Function EnterPoint(ByVal plot As frmABVerifier, ByVal series As ABSeries, ByVal a As Double, ByVal b As Double) As ABPoint
         Dim grid As ABGridControl = SeriesGrid(plot, series)
-        Dim row As Integer = grid.NewRowIndex
-        Dim values() As Double = {Math.Floor(a / 12), a Mod 12, Math.Floor(b / 12), b Mod 12}
-        For column As Integer = 1 To 4
-            grid.CurrentCell = grid.Rows(row).Cells(column)
-            grid.BeginEdit(True)
-            grid.EditingControl.Text = values(column - 1).ToString()
-            grid.EndEdit()
-        Next
+        TypeRow(grid, grid.NewRowIndex, Math.Floor(a / 12).ToString(), (a Mod 12).ToString(), Math.Floor(b / 12).ToString(), (b Mod 12).ToString())
         Return series.Last()
     End Function
 

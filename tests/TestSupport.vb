@@ -41,6 +41,27 @@ Friend Module TestSupport
         Return DirectCast(mainForm.ActiveMdiChild, frmABVerifier)
     End Function
 
+    ''' <summary>The grid on the plot window's tab for the series.</summary>
+    Friend Function SeriesGrid(ByVal plot As frmABVerifier, ByVal series As ABSeries) As ABGridControl
+        Dim tabs As TabControl = Member(Of TabControl)(plot, If(series.Plot.IsPrimaryPlot, "PrimarySeriesTabControl", "SecondarySeriesTabControl"))
+        Return tabs.TabPages.Cast(Of TabPage)().Select(Function(t) TryCast(t.Tag, ABGridControl)).First(Function(g) g IsNot Nothing AndAlso g.Series Is series)
+    End Function
+
+    ''' <summary>Types text into a grid cell as a user does: begin edit, type, end edit.</summary>
+    Friend Sub TypeCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
+        grid.CurrentCell = grid.Rows(row).Cells(col)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = text
+        grid.EndEdit()
+    End Sub
+
+    ''' <summary>Types A (ft, in) and B (ft, in) into a row of a feet-inches series grid.</summary>
+    Friend Sub TypeRow(ByVal grid As DataGridView, ByVal row As Integer, ParamArray values() As String)
+        For column As Integer = 1 To 4
+            TypeCell(grid, row, column, values(column - 1))
+        Next
+    End Sub
+
     ''' <summary>A designer field or private member of a form, by its name.</summary>
     Friend Function Member(Of T)(ByVal owner As Object, ByVal name As String) As T
         Const flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public

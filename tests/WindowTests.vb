@@ -67,14 +67,6 @@ Public Class WindowTests
         Return grid
     End Function
 
-    ''' <summary>Types text into a grid cell as a user does: begin edit, type, end edit.</summary>
-    Private Shared Sub TypeCell(ByVal grid As DataGridView, ByVal row As Integer, ByVal col As Integer, ByVal text As String)
-        grid.CurrentCell = grid.Rows(row).Cells(col)
-        grid.BeginEdit(True)
-        grid.EditingControl.Text = text
-        grid.EndEdit()
-    End Sub
-
     ''' <summary>Types a number into the feet part of a feet-inches box and leaves it, as a user does.</summary>
     Private Shared Sub TypeFeet(ByVal box As Control, ByVal text As String)
         Dim feet As TextBox = Member(Of TextBox)(box, "txtFtPart")
@@ -125,8 +117,8 @@ Public Class WindowTests
             Dim grid As ABGridControl = DataPointsGrid(plot)
             ' Each point is typed into the empty new row. 10'-0" stake: A 7'-6", B 12'-6" lies above
             ' stake A; swapped, above stake B.
-            TypeCell(grid, 0, 1, "7") : TypeCell(grid, 0, 2, "6") : TypeCell(grid, 0, 3, "12") : TypeCell(grid, 0, 4, "6")
-            TypeCell(grid, 1, 1, "12") : TypeCell(grid, 1, 2, "6") : TypeCell(grid, 1, 3, "7") : TypeCell(grid, 1, 4, "6")
+            TypeRow(grid, 0, "7", "6", "12", "6")
+            TypeRow(grid, 1, "12", "6", "7", "6")
             ' Entering and leaving the new row adds no point.
             grid.CurrentCell = grid.Rows(2).Cells(1)
             grid.CurrentCell = grid.Rows(0).Cells(1)
