@@ -90,7 +90,8 @@ Public Class PrintTests
             Dim doc As ABDocument = NewPlotWithTwoSeries(mainForm)
             Dim pages, previewed As Integer
             AddHandler doc.PrintDocument.PrintPage, Sub() pages += 1
-            AnswerDialog(Sub(f) f.Close(), Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuFilePrintPreview").PerformClick())
+            ' A preview builds its pages when it is first drawn, so each is drawn before it is closed.
+            AnswerDialog(Sub(f) CloseDrawn(f), Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuFilePrintPreview").PerformClick())
             Assert.Equal(4, pages)
 
             ' File > Print: Preview (closed), then Print.
@@ -103,7 +104,7 @@ Public Class PrintTests
                                                               Member(Of Button)(f, "btnPrint").PerformClick()
                                                           End Sub))
                              Else
-                                 f.Close()
+                                 CloseDrawn(f)
                              End If
                          End Sub, Sub() Member(Of ToolStripMenuItem)(mainForm, "mnuFilePrint").PerformClick(), True)
             Assert.Equal({4, 8}, {previewed, pages})
@@ -148,6 +149,12 @@ Public Class PrintTests
         Next
         doc.EndInit(True)
         Application.DoEvents()
+    End Sub
+
+    ''' <summary>Closes a preview once its pages have been drawn, as a user sees them before closing it.</summary>
+    Private Shared Sub CloseDrawn(ByVal f As Form)
+        DirectCast(f, PrintPreviewDialog).PrintPreviewControl.Refresh()
+        f.Close()
     End Sub
 
     ''' <summary>Builds the pages as a preview does; records each page's orientation if asked.</summary>
