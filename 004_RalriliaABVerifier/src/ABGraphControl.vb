@@ -926,38 +926,31 @@ Friend NotInheritable Class ABGraphControl
                 Me._Point1.CalculateScreenCoordinates(Me._TransformMatrix)
             End If
 
-            Select Case Me._ActiveCommand
-                Case Commands.DrawPerimeterDimension
-                    'The end point has to be another point of the start point's series
-                    If Me._SnapPoint IsNot Nothing AndAlso Me._SnapPoint IsNot Me._Point1 AndAlso _
-                            Me._SnapPoint.Series Is Me._Point1.Series Then
-                        Me._Point2 = Me._SnapPoint
-                    Else
-                        Me._Point2 = Nothing
-                    End If
+            If Me._ActiveCommand = Commands.DrawPerimeterDimension Then
+                'The end point has to be another point of the start point's series
+                If Me._SnapPoint IsNot Nothing AndAlso Me._SnapPoint IsNot Me._Point1 AndAlso _
+                        Me._SnapPoint.Series Is Me._Point1.Series Then
+                    Me._Point2 = Me._SnapPoint
+                Else
+                    Me._Point2 = Nothing
+                End If
 
-                Case Commands.DrawLine, Commands.DrawLinearDimension, Commands.DrawLeader
-                    If (Control.ModifierKeys And Keys.Control) = Keys.Control Then
-                        'Keep the second point horizontal or vertical from the first one on screen
-                        Dim ptf1 As PointF = Me._Point1.ScreenCoordinates
-                        If Math.Abs(e.X - ptf1.X) >= Math.Abs(e.Y - ptf1.Y) Then
-                            Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(e.X, ptf1.Y)))
-                        Else
-                            Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(ptf1.X, e.Y)))
-                        End If
-                    ElseIf Me._SnapPoint IsNot Nothing Then
-                        Me._Point2 = Me._SnapPoint
-                    Else
-                        Me._Point2 = Me.GetPlotPointFromScreenLocation(e.Location)
-                    End If
+            ElseIf (Control.ModifierKeys And Keys.Control) = Keys.Control AndAlso _
+                    (Me._ActiveCommand = Commands.DrawLine OrElse Me._ActiveCommand = Commands.DrawLinearDimension OrElse _
+                     Me._ActiveCommand = Commands.DrawLeader) Then
+                'Keep the second point of a line, dimension or leader horizontal or vertical from the first one on screen
+                Dim ptf1 As PointF = Me._Point1.ScreenCoordinates
+                If Math.Abs(e.X - ptf1.X) >= Math.Abs(e.Y - ptf1.Y) Then
+                    Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(e.X, ptf1.Y)))
+                Else
+                    Me._Point2 = Me.GetPlotPointFromScreenLocation(Point.Round(New PointF(ptf1.X, e.Y)))
+                End If
 
-                Case Else
-                    If Me._SnapPoint IsNot Nothing Then
-                        Me._Point2 = Me._SnapPoint
-                    Else
-                        Me._Point2 = Me.GetPlotPointFromScreenLocation(e.Location)
-                    End If
-            End Select
+            ElseIf Me._SnapPoint IsNot Nothing Then
+                Me._Point2 = Me._SnapPoint
+            Else
+                Me._Point2 = Me.GetPlotPointFromScreenLocation(e.Location)
+            End If
 
             Me._SecondBufferRequired = True
             Me.DrawPlot(False)
