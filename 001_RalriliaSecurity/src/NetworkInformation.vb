@@ -63,10 +63,7 @@ Friend NotInheritable Class NetworkInformation
                 NetApiBufferFree(nameBuffer)
             End Try
 
-        Catch ex As DllNotFoundException
-            Return New NetworkInformation(JoinStatus.Unjoined, String.Empty)
-
-        Catch ex As EntryPointNotFoundException
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
             Return New NetworkInformation(JoinStatus.Unjoined, String.Empty)
 
         End Try

@@ -68,10 +68,7 @@ Friend Module SecurityUtilities
             End If
             Return serialNumber
 
-        Catch ex As DllNotFoundException
-            Return GetFileSystemId(RootPath)
-
-        Catch ex As EntryPointNotFoundException
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
             Return GetFileSystemId(RootPath)
 
         End Try

@@ -647,10 +647,7 @@ Friend NotInheritable Class ABGraphControl
         Try
             Me._KeyADown = ((GetKeyState(System.Windows.Forms.Keys.A) And 32768) = 32768)
             Me._KeyBDown = ((GetKeyState(System.Windows.Forms.Keys.B) And 32768) = 32768)
-        Catch ex As EntryPointNotFoundException
-            Me._KeyADown = False
-            Me._KeyBDown = False
-        Catch ex As DllNotFoundException
+        Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
             Me._KeyADown = False
             Me._KeyBDown = False
         End Try
