@@ -169,7 +169,7 @@ Friend NotInheritable Class ColorPanelCtrl
 					_SelectionPen.Width = 2
 				End If
 				If _ColorList.Count < nColumns * nRows Then
-					For n As Integer = _ColorList.Count To nColumns * nRows
+					For n As Integer = _ColorList.Count To nColumns * nRows - 1
 						_ColorList.Add(Color.FromArgb(255, n, 0, 0))
 					Next
 				End If
