@@ -113,21 +113,22 @@ Public NotInheritable Class ArchitecturalBox
             Return _Maximum
         End Get
         Set(ByVal value As Double)
-            _Maximum = value
-            If _Value = _Maximum AndAlso Not _AcceptsMaxValue Then
-                ' _Maximum is already stored when this throws.
+            If _Value = value AndAlso Not _AcceptsMaxValue Then
+                ' _Maximum is not yet stored when this throws.
                 Throw New Exception(
                     $"Value of '{value}' is not valid for 'Maximum'. 'Maximum' should not equal to 'Value'.")
-            ElseIf _Value > _Maximum Then
+            ElseIf _Value > value Then
                 If _AcceptsMaxValue Then
                     ' Clamping goes through SetNewValue and raises ValueChanged as an automatic
                     ' change.
+                    _Maximum = value
                     Value = _Maximum
                 Else
                     Throw New Exception(
                         $"Value of '{value}' is not valid for 'Maximum'. 'Maximum' should be greater than 'Value'.")
                 End If
             End If
+            _Maximum = value
         End Set
     End Property
 
@@ -159,7 +160,7 @@ Public NotInheritable Class ArchitecturalBox
     End Property
 
     <Description("Get or Set the precision of the value of this control."),
-    DefaultValue(0.0), Category("Data")>
+    DefaultValue(2), Category("Data")>
     Public Property Precision() As Int32
         Get
             Return _Precision
@@ -427,9 +428,11 @@ Public NotInheritable Class ArchitecturalBox
             Else
                 Text = "0'"
             End If
+            _IsEditing = False
             Return
         End If
         Text = Common.GetFormattedValue(_Value, _Precision, _Fraction)
+        _IsEditing = False
     End Sub
 
     ''' <summary>
@@ -527,11 +530,16 @@ Public NotInheritable Class ArchitecturalBox
         If _NonNumberEntered Then
             e.Handled = True
         Else
-            ' Only an accepted character marks the text as edited, so validation parses the text
-            ' only after the user has typed.
+            ' An accepted character marks the text as edited, so validation parses the text
+            ' after the user has typed.
             _IsEditing = True
         End If
         MyBase.OnKeyPress(e)
+    End Sub
+
+    Protected Overrides Sub OnTextChanged(e As EventArgs)
+        _IsEditing = True
+        MyBase.OnTextChanged(e)
     End Sub
 
     Protected Overrides Sub OnValidating(e As CancelEventArgs)
