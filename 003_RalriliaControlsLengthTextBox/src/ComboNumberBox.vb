@@ -176,6 +176,7 @@ Public NotInheritable Class ComboNumberBox
             Exit Sub
         End If
 
+        Dim oldInValue As Double = Me.txtInPart.Value
         'check if value contains decimal point, if so, move decimal part to in box.
         If e.NewValue - Fix(e.NewValue) Then
             Me.m_SuspendFlag = True
@@ -189,7 +190,7 @@ Public NotInheritable Class ComboNumberBox
         'NOTE: we only bubble this event up if it came from a feet box change. Otherwise, it is a readonly value
         'that is changed because other user has changed the control, and therefore we do no need to raise the event, only to update the 'shadow box's value 
         Dim newValueFT As Double = e.NewValue * 12 + Me.txtInPart.Value
-        Dim oldValueFT As Double = e.OldValue * 12 + Me.txtInPart.Value
+        Dim oldValueFT As Double = e.OldValue * 12 + oldInValue
         Dim CEA As New ValueChangedEventArgs(newValueFT, oldValueFT, e.Action)
         RaiseEvent ValueChanged(Me, CEA)
 
