@@ -611,10 +611,10 @@ Public NotInheritable Class NumberBox
       ' Empty text means zero; with the default Minimum of 0 and AcceptsMinValue this is accepted.
       If String.IsNullOrEmpty(Me.Text) Then
         newValue = 0.0
-      Else
-        ' Conversion follows the current culture; text CDbl cannot convert raises an exception out
-        ' of Validating.
-        newValue = CDbl(Me.Text)
+      ElseIf Not Double.TryParse(Me.Text, newValue) Then
+        ' Conversion follows the current culture; text that cannot be converted keeps the current
+        ' value, which is redrawn.
+        newValue = _Value
       End If
 
       ' Manual lets the rollback paths redraw the text; range exceptions propagate from here.
