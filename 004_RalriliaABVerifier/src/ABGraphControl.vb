@@ -615,9 +615,13 @@ Friend NotInheritable Class ABGraphControl
         End If
 
         For Each BrushColor As SolidBrush In _BrushList.Values
-            If Not BrushColor.Color.IsKnownColor Then
-                BrushColor.Dispose()
-            End If
+            BrushColor.Dispose()
+        Next
+
+        For Each penColorList As Dictionary(Of Color, Pen) In _PenList.Values
+            For Each pn As Pen In penColorList.Values
+                pn.Dispose()
+            Next
         Next
 
         If _TempFont IsNot Nothing Then
@@ -738,6 +742,7 @@ Friend NotInheritable Class ABGraphControl
                         Me.DrawPlot(True)
                         Me._Document.SetDocumentDirty(False)
                     End If
+                    objProperties.Dispose()
                 End If
         End Select
     End Sub
@@ -1288,6 +1293,7 @@ Friend NotInheritable Class ABGraphControl
                 Me._SecondBufferRequired = False
                 Me.DrawPlot(False)
             End If
+            objProperties.Dispose()
 
             Me._Point1 = Nothing
             Me._Point2 = Nothing
@@ -1332,6 +1338,7 @@ Friend NotInheritable Class ABGraphControl
             Else
                 objTextBase.Dispose()
             End If
+            objProperties.Dispose()
         Else
             'open the values in the Properties dialog box
             Dim objProperties As frmProperties
@@ -1341,6 +1348,7 @@ Friend NotInheritable Class ABGraphControl
                 Me.DrawPlot(True)
                 Me._Document.SetDocumentDirty(False)
             End If
+            objProperties.Dispose()
         End If
 
         Return DrawingEntity
@@ -1383,6 +1391,7 @@ Friend NotInheritable Class ABGraphControl
                 Me._SecondBufferRequired = False
                 Me.DrawPlot(False)
             End If
+            objProperties.Dispose()
 
             Me._Point1 = Nothing
             Me._Point2 = Nothing
@@ -2077,6 +2086,7 @@ Friend NotInheritable Class ABGraphControl
                     grfx.FillRectangle(grBrush, New Rectangle(New Point(0, 0), Me.Size))
                     grfx.DrawRectangle(Pens.Navy, Rectangle.Inflate(New Rectangle(New Point(0, 0), Me.Size), -1, -1))
                     grfx.DrawImage(CT_Logo, rc, 0, 0, CT_Logo.Width, CT_Logo.Height, GraphicsUnit.Pixel, ImgAttr)
+                    CT_Logo.Dispose()
                 End Using
             End Using
 
@@ -2289,6 +2299,7 @@ Friend NotInheritable Class ABGraphControl
                 Me._TransformMatrix = TransformMatrix
                 ' Invert works in place, so a clone is inverted. A singular matrix leaves
                 ' _InvertedMatrix Nothing, and screen picking then returns Nothing.
+                If Me._InvertedMatrix IsNot Nothing Then Me._InvertedMatrix.Dispose()
                 If Me._TransformMatrix.IsInvertible Then
                     Me._InvertedMatrix = TransformMatrix.Clone()
                     Me._InvertedMatrix.Invert()
