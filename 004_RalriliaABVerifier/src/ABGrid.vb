@@ -295,6 +295,9 @@ Friend NotInheritable Class ABGrid
         ' matrix that cannot be inverted leaves the previous inverse in place, or Nothing
         ' before the first invertible one. Dragging depends on that inverse.
         If TransformMatrix.IsInvertible Then
+            If _InvertTransformMatrix IsNot Nothing Then
+                _InvertTransformMatrix.Dispose()
+            End If
             _InvertTransformMatrix = TransformMatrix.Clone
             _InvertTransformMatrix.Invert()
         End If
