@@ -309,6 +309,7 @@ Friend NotInheritable Class ABGridControl
             ' Raised once after focus is lost, with no current point; resetting _LastRowIndex
             ' to -1 stops later row leaves from repeating it.
             If (Not _HasFocus AndAlso _LastRowIndex <> -1) Then
+                _SelectedPointList.Clear()
                 RaiseEvent PointSelectionChanged(Me, New ABPointListEventArgs(_SelectedPointList, Nothing))
                 _LastRowIndex = -1
             End If
