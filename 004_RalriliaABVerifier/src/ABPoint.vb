@@ -770,8 +770,8 @@ Friend NotInheritable Class ABPoint
     ''' <returns>Cloned orphan point with the Pseudo series</returns>
     ''' <remarks>All data and the label will be kept.</remarks>
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        ' The private constructor skips GetPointNumber and _Number is not copied, so the clone's
-        ' Number is 0 even though the label is kept. Tag is not copied either.
+        ' The private constructor skips GetPointNumber, so _Number is copied along with the
+        ' label. Tag is not copied.
         Dim NewPoint As New ABPoint
         With NewPoint
             ' Clones are orphans on the PseudoSeries, so editing them never marks the document
@@ -779,6 +779,7 @@ Friend NotInheritable Class ABPoint
             ._Series = _Series.Plot.PseudoSeries
             ._IsValid = _IsValid
             ._Label = _Label
+            ._Number = _Number
             ._PlotCoordinates = _PlotCoordinates
             ._ScreenCoordinates = _ScreenCoordinates
             ._A = _A
