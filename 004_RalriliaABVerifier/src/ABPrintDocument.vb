@@ -447,6 +447,7 @@ Partial Friend NotInheritable Class ABPrintDocument
         grfx.DrawString(DocumentName, _ItalicFontPrint, Brushes.Black, rFooter, sf)
         sf.Alignment = StringAlignment.Far
         grfx.DrawString(String.Format("Page {0}", _PageNumber), _ItalicFontPrint, Brushes.Black, rFooter, sf)
+        sf.Dispose()
 
         _PageNumber += 1
 
@@ -511,6 +512,7 @@ Partial Friend NotInheritable Class ABPrintDocument
         Else
             grfx.DrawString(String.Format("{0}, Stake Distance:{1}", PlotName, sDistanceText), _BoldItalicFontPrint, Brushes.Black, rBounds, sf)
         End If
+        sf.Dispose()
         ' Leaves a gap of 10 below the heading before the first row of the columns.
         StartY += RowHeight + 10
 
