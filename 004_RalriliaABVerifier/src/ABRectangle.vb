@@ -183,6 +183,7 @@ Friend NotInheritable Class ABRectangle
         _TransformMatrix = TransformMatrix
         If TransformMatrix.IsInvertible = True Then
             ' Invert works in place, so it runs on a clone to leave the caller's matrix untouched.
+            If _InvertTransformMatrix IsNot Nothing Then _InvertTransformMatrix.Dispose()
             _InvertTransformMatrix = TransformMatrix.Clone()
             _InvertTransformMatrix.Invert()
         End If
