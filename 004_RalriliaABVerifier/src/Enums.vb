@@ -179,6 +179,8 @@ Friend MustInherit Class ABArrowBase
 
                 Dim u_point As PointF = Tools.GetTransformPoint(arrow_midpoint, u_matrix)
                 Dim l_point As PointF = Tools.GetTransformPoint(arrow_midpoint, l_matrix)
+                u_matrix.Dispose()
+                l_matrix.Dispose()
 
                 ' The polyline runs side, tip, side. Closing it adds the base edge; Open
                 ' leaves that edge off, so the head is a bare V.
@@ -200,6 +202,7 @@ Friend MustInherit Class ABArrowBase
                 Dim matrix As New Drawing2D.Matrix()
                 matrix.RotateAt(45, StartPoint)
                 matrix.TransformPoints(pts)
+                matrix.Dispose()
                 Dim pt1 As PointF = pts(0)
                 Dim pt2 As PointF = pts(1)
                 path.AddLine(pt1, pt2)
@@ -232,6 +235,8 @@ Friend MustInherit Class ABArrowBase
 
                 Dim u_point As PointF = Tools.GetTransformPoint(arrow_midpoint, u_matrix)
                 Dim l_point As PointF = Tools.GetTransformPoint(arrow_midpoint, l_matrix)
+                u_matrix.Dispose()
+                l_matrix.Dispose()
 
                 path.AddLines(New PointF() {u_point, StartPoint, l_point})
                 If ArrowStyle <> ArrowStyle.Open Then
@@ -249,6 +254,7 @@ Friend MustInherit Class ABArrowBase
                 Dim matrix As New Drawing2D.Matrix()
                 matrix.RotateAt(45, StartPoint)
                 matrix.TransformPoints(pts)
+                matrix.Dispose()
                 Dim pt1 As PointF = pts(0)
                 Dim pt2 As PointF = pts(1)
                 path.AddLine(pt1, pt2)
