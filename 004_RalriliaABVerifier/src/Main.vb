@@ -118,7 +118,7 @@ Module Main
             Dim da = New dbCustomersDataTableAdapter()
             da.Fill(CustomerTable)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             Monitor.Pulse(CustomerTable)
             Monitor.Exit(CustomerTable)
