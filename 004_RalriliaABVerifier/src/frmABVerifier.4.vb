@@ -151,6 +151,7 @@ Partial Friend NotInheritable Class frmABVerifier
             TabControl.SelectTab(TabControl.TabCount - 2)
             MyDocument.SetDocumentDirty(False)
         End If
+        SeriesInfoDialog.Dispose()
 
     End Sub
 
@@ -377,6 +378,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 MyDocument.SetDocumentDirty(True)
             End If
         End If
+        SeriesInfoDialog.Dispose()
 
     End Sub
 
@@ -566,6 +568,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     ' No need to add a point after the last point.
                     If InsertRowsDialog.cboPoints.SelectedIndex = InsertRowsDialog.cboPoints.Items.Count - 1 _
                             AndAlso InsertRowsDialog.optAfter.Checked Then
+                        InsertRowsDialog.Dispose()
                         Exit Sub
                     End If
 
@@ -602,6 +605,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     End Try
 
                 End If
+                InsertRowsDialog.Dispose()
             End If
 
         Else
@@ -822,6 +826,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     ' As when adding a series, the new page is taken to be the second-to-last tab.
                     TabControl.SelectTab(TabControl.TabCount - 2)
                 End If
+                SeriesInfoDialog.Dispose()
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -894,6 +899,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     ' As when adding a series, the new page is taken to be the second-to-last tab.
                     TabControl.SelectTab(TabControl.TabCount - 2)
                 End If
+                SeriesInfoDialog.Dispose()
 
             Catch ex As Exception
                 MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
