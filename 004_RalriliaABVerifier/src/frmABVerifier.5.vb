@@ -180,6 +180,7 @@ Partial Friend NotInheritable Class frmABVerifier
         MyDocument.SetDocumentDirty(True)
       End If
     End If
+    SeriesInfo.Dispose()
 
   End Sub
 
@@ -410,6 +411,7 @@ Partial Friend NotInheritable Class frmABVerifier
           MainTabControl.SelectedTab = ContextParam.MainTabPage
         End If
       End If
+      SeriesInfo.Dispose()
     Catch ex As Exception
       MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
     Finally
@@ -470,6 +472,7 @@ Partial Friend NotInheritable Class frmABVerifier
           MainTabControl.SelectedTab = ContextParam.MainTabPage
         End If
       End If
+      SeriesInfo.Dispose()
     Catch ex As Exception
       MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
     Finally
