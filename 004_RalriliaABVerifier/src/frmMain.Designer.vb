@@ -370,7 +370,7 @@ Partial Class frmMain
         Me.mnuToolsFlipEnds.Image = My.Resources.Resources.MirrorY
         Me.mnuToolsFlipEnds.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.mnuToolsFlipEnds.Name = "mnuToolsFlipEnds"
-        Me.mnuToolsFlipEnds.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
+        Me.mnuToolsFlipEnds.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Shift) Or System.Windows.Forms.Keys.E), System.Windows.Forms.Keys)
         Me.mnuToolsFlipEnds.Size = New System.Drawing.Size(181, 22)
         Me.mnuToolsFlipEnds.Text = "&Flip Ends"
         '
