@@ -627,7 +627,13 @@ Friend NotInheritable Class frmPreferences
         End If
 
         ' Dealer rows were changed in memory as the user edited. This pushes them to the database,
-        ' and AcceptChanges then clears their row states.
+        ' and AcceptChanges then clears their row states. The row still being edited is ended
+        ' first; one that cannot be committed, such as a new row without a dealer#, is dropped.
+        Try
+            Me.CustomersBindingSource.EndEdit()
+        Catch ex As Exception
+            Me.CustomersBindingSource.CancelEdit()
+        End Try
         If _DealersDatabaseChanged Then
             Try
                 Dim dataAdapter As New dbCustomersDataTableAdapter
