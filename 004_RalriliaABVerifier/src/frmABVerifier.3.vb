@@ -745,6 +745,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 Else
                     e.Cancel = True
                 End If
+                SeriesForm.Dispose()
             End If
         End If
     End Sub
