@@ -90,6 +90,20 @@ Public Class DialogsTests
             box.Text = "144"
             Invoke(box, "OnValidating", New CancelEventArgs())
             Assert.Equal(63.5, box.Value)
+
+            ' Text changed without a typed character (Delete, paste) is read too.
+            Invoke(box, "OnValidated", EventArgs.Empty)
+            box.Text = "6'"
+            Invoke(box, "OnValidating", New CancelEventArgs())
+            Assert.Equal(72.0, box.Value)
+
+            ' A number box left with text that is no number keeps its value.
+            Dim number As New Ralrilia.Controls.LengthTextBox.NumberBox() With {.Value = 6}
+            host.Controls.Add(number)
+            Invoke(number, "OnKeyPress", New KeyPressEventArgs("."c))
+            number.Text = "."
+            Invoke(number, "OnValidating", New CancelEventArgs())
+            Assert.Equal(6.0, number.Value)
         End Using
 
         Using combo As New Ralrilia.Controls.LengthTextBox.ComboNumberBox()
