@@ -544,11 +544,11 @@ Public NotInheritable Class ArchitecturalBox
 
     Protected Overrides Sub OnValidating(e As CancelEventArgs)
         If _IsEditing Then
-            Dim GeneralNumber, Numerator As Double
-            If Common.TryParse(Text, GeneralNumber, Numerator, 0.0) Then
+            Dim ft, [in] As Double
+            If Common.TryParse(Text, ft, [in], 0.0) Then
                 ' The text is parsed as feet plus inches and stored in inches. For example, 5 and
                 ' 6.5 give 5 * 12 + 6.5 = 66.5.
-                SetNewValue(GeneralNumber * 12 + Numerator, Action.Manual, False)
+                SetNewValue(ft * 12 + [in], Action.Manual, False)
             Else
                 MsgBox("Unregconized format.", vbExclamation + vbOKOnly, "Error")
                 ' Cancelling keeps focus in the control until the text parses.

@@ -187,14 +187,14 @@ Public Module Common
                 If groups.Success Then
                     ' Captures may be empty, as in "/4". Converting an empty string to Double
                     ' throws, and the Catch below then returns False.
-                    Dim integerValue As Double = groups.Groups(1).Value.Trim()
+                    Dim numer As Double = groups.Groups(1).Value.Trim()
                     Dim denom As Double = groups.Groups(2).Value.Trim()
                     ' A zero denominator fails the parse instead of yielding an infinite
                     ' value.
                     If denom = 0 Then
                         Return False
                     Else
-                        [in] = integerValue / denom
+                        [in] = numer / denom
                     End If
                 Else
                     'OK, if it did not work, it must be the long form notation. Like 3'-3 3/16" or 1.0'- 4 1/2" or 2' 3" or 5'-1/2", etc...
@@ -216,13 +216,13 @@ Public Module Common
                                 [in] = CDbl(inchText)
                             Else
                                 'we have the whole inches form. Get whole inches and fraction values.
-                                Dim DenomVal As String = groups.Groups(6).Value.Trim()
+                                Dim wholeInchText As String = groups.Groups(6).Value.Trim()
                                 Dim numer As Double = groups.Groups(10).Value.Trim()
                                 Dim denom As Double = groups.Groups(11).Value.Trim()
                                 If denom = 0 Then
                                     Return False
                                 Else
-                                    [in] = CDbl(IIf(String.IsNullOrEmpty(DenomVal), 0, DenomVal)) + numer / denom
+                                    [in] = CDbl(IIf(String.IsNullOrEmpty(wholeInchText), 0, wholeInchText)) + numer / denom
                                 End If
                             End If
                         End If
