@@ -1031,14 +1031,14 @@ Friend NotInheritable Class ABGraphControl
         ElseIf Not Me._FirstCorner.IsEmpty Then
             'We were just make a drag selection on the screen
             'Traverse all drawing objects and select all which are within the selection box drawn on screen
-            Dim DeselectPreviousObjects As Boolean
-            DeselectPreviousObjects = False
+            Dim KeepPreviousSelection As Boolean
+            KeepPreviousSelection = False
 
             ' With Shift the current selection stays, and points and drawing entities already in it
             ' are not added twice. Without Shift it is replaced.
             If (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
                 'If we hold down the shift key then add to selection list
-                DeselectPreviousObjects = True
+                KeepPreviousSelection = True
             Else
                 'If we release without holding down Shift then clear the SelectedObjects.
                 Me._SelectedObjects.Clear()
@@ -1053,7 +1053,7 @@ Friend NotInheritable Class ABGraphControl
                         If Not p.IsScreenCoordinateDefined Then
                             p.CalculateScreenCoordinates(Me._TransformMatrix)
                         End If
-                        If p.IsWithinBox(Me._SelectionBox) AndAlso (DeselectPreviousObjects = False OrElse Not Me._SelectedObjects.Contains(p)) Then
+                        If p.IsWithinBox(Me._SelectionBox) AndAlso (KeepPreviousSelection = False OrElse Not Me._SelectedObjects.Contains(p)) Then
                             Me._SelectedObjects.Add(p)
                         End If
                     End If
@@ -1062,7 +1062,7 @@ Friend NotInheritable Class ABGraphControl
                 For Each objDrawingEntity As IABObject In Me._Document.DrawingObjectList
                     If objDrawingEntity.IsSelectable AndAlso objDrawingEntity.IsValid AndAlso _
                             objDrawingEntity.IsWithinBox(Me._SelectionBox) Then
-                        If DeselectPreviousObjects = False OrElse Not Me._SelectedObjects.Contains(objDrawingEntity) Then
+                        If KeepPreviousSelection = False OrElse Not Me._SelectedObjects.Contains(objDrawingEntity) Then
                             Me._SelectedObjects.Add(objDrawingEntity)
                         End If
                     End If
@@ -1271,12 +1271,12 @@ Friend NotInheritable Class ABGraphControl
             ' head_pt lies one pixel beyond _Point2 on the line from _Point1. Worked example:
             ' _Point1 at (0, 0) and _Point2 at (30, 40) give a distance of 50, a factor of 51/50
             ' and a head at (31, 41).
-            Dim end_pt As System.Drawing.PointF = Me._Point1.ScreenCoordinates
-            Dim start_pt As System.Drawing.PointF = Me._Point2.ScreenCoordinates
-            Dim MyDistance As Double = Me.GetDistance(end_pt, start_pt)
-            dx = (start_pt.X - end_pt.X) * (MyDistance + 1.0#) / MyDistance
-            dy = (start_pt.Y - end_pt.Y) * (MyDistance + 1.0#) / MyDistance
-            head_pt = New System.Drawing.Point(CInt(end_pt.X + dx), CInt(end_pt.Y + dy))
+            Dim start_pt As System.Drawing.PointF = Me._Point1.ScreenCoordinates
+            Dim end_pt As System.Drawing.PointF = Me._Point2.ScreenCoordinates
+            Dim MyDistance As Double = Me.GetDistance(start_pt, end_pt)
+            dx = (end_pt.X - start_pt.X) * (MyDistance + 1.0#) / MyDistance
+            dy = (end_pt.Y - start_pt.Y) * (MyDistance + 1.0#) / MyDistance
+            head_pt = New System.Drawing.Point(CInt(start_pt.X + dx), CInt(start_pt.Y + dy))
 
             Dim objProperties As frmProperties
             Dim objLeader As ABLeader
@@ -2443,8 +2443,8 @@ Friend NotInheritable Class ABGraphControl
         If Me._Point1 Is Nothing OrElse Me._Point2 Is Nothing Then Return
 
         Dim LinearDistance As Double
-        Dim end_pt As PointF
         Dim start_pt As PointF
+        Dim end_pt As PointF
         Dim midpointF As PointF
 
         'Redraw the current dimension
@@ -2454,11 +2454,11 @@ Friend NotInheritable Class ABGraphControl
             Me._TempFont = New Font(My.Settings.DefaultDimensionFontName, My.Settings.DefaultDimensionFontSize, My.Settings.DefaultDimensionFontStyle)
         End If
 
-        end_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
-        start_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
+        start_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
+        end_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
 
         'Calculate the midpoint between the next 2 points
-        midpointF = New PointF((end_pt.X + start_pt.X) / 2, (end_pt.Y + start_pt.Y) / 2)
+        midpointF = New PointF((start_pt.X + end_pt.X) / 2, (start_pt.Y + end_pt.Y) / 2)
 
         'We have to find the text midpoint
         LinearDistance = Me._Point1.GetDistanceTo(Me._Point2)
@@ -2466,7 +2466,7 @@ Friend NotInheritable Class ABGraphControl
         Dim Txt As String
         Txt = Me.GetDimensionText(LinearDistance, 2)
 
-        grfxBitmap.DrawLine(Me._PenDashWhite, end_pt, start_pt)
+        grfxBitmap.DrawLine(Me._PenDashWhite, start_pt, end_pt)
         grfxBitmap.DrawString(Txt, Me._TempFont, Brushes.Yellow, midpointF, Me._StringFormatCenterMiddle)
 
     End Sub
@@ -2510,16 +2510,16 @@ Friend NotInheritable Class ABGraphControl
     End Sub
 
     Private Sub DrawToScreenLine(ByVal grfxBitmap As Graphics)
-        Dim end_pt As PointF
         Dim start_pt As PointF
+        Dim end_pt As PointF
 
         If Me._Point1 Is Nothing OrElse Me._Point2 Is Nothing Then Return
 
-        end_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
-        start_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
+        start_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
+        end_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
 
         'Redraw the current Line
-        grfxBitmap.DrawLine(Me._PenDashWhite, end_pt, start_pt)
+        grfxBitmap.DrawLine(Me._PenDashWhite, start_pt, end_pt)
 
         'We need to draw the arrow.
         If My.Settings.DefaultLineArrowSize <= 0 Then Exit Sub
@@ -2527,7 +2527,7 @@ Friend NotInheritable Class ABGraphControl
         If My.Settings.DefaultLineStartArrowStyle <> 0 Then
             ' Arrow sizes from settings are in plot units. Multiplying by _ScaleFactor gives the
             ' pixel size the finished line will show.
-            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLineStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
+            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLineStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLineStartArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
                         'Outline it
@@ -2541,7 +2541,7 @@ Friend NotInheritable Class ABGraphControl
         End If
 
         If My.Settings.DefaultLineEndArrowStyle <> 0 Then
-            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLineEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
+            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLineEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLineEndArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
                         'Outline it
@@ -2607,22 +2607,22 @@ Friend NotInheritable Class ABGraphControl
     End Sub
 
     Private Sub DrawToScreenLeader(ByVal grfxBitmap As Graphics)
-        Dim end_pt As PointF
         Dim start_pt As PointF
+        Dim end_pt As PointF
 
         If Me._Point1 Is Nothing OrElse Me._Point2 Is Nothing Then Return
-        end_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
-        start_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
+        start_pt = Tools.GetTransformPoint(Me._Point1.PlotCoordinates, Me._TransformMatrix)
+        end_pt = Tools.GetTransformPoint(Me._Point2.PlotCoordinates, Me._TransformMatrix)
 
         'Redraw the current Line
-        grfxBitmap.DrawLine(Me._PenDashWhite, end_pt, start_pt)
+        grfxBitmap.DrawLine(Me._PenDashWhite, start_pt, end_pt)
 
         'We need to draw the arrow.
         If My.Settings.DefaultLeaderArrowSize <= 0 Then Exit Sub
 
         If My.Settings.DefaultLeaderStartArrowStyle <> 0 Then
             ' Arrow sizes are plot units, scaled to pixels as for the line preview.
-            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLeaderStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
+            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLeaderStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLeaderStartArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
                         'Outline it
@@ -2635,7 +2635,7 @@ Friend NotInheritable Class ABGraphControl
         End If
 
         If My.Settings.DefaultLeaderEndArrowStyle <> 0 Then
-            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLeaderEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
+            Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLeaderEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLeaderEndArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
                         'Outline it
