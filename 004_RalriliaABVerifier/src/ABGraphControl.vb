@@ -1750,11 +1750,9 @@ Friend NotInheritable Class ABGraphControl
                 If Not PrintThisEntity(.DrawingEntity, PrintDocument) Then Continue For
 
                 If .Pen Is Nothing Then
-                    Dim printBrush As Brush = Me.GetPrintBrush(.Brush, PrintDocument.PrintInColor)
-                    grfx.FillPath(printBrush, .Path)
+                    grfx.FillPath(Me.GetPrintBrush(.Brush, PrintDocument.PrintInColor), .Path)
                 Else
-                    Dim printpen As Pen = Me.GetPrintPen(.Pen, PrintDocument.PrintInColor)
-                    grfx.DrawPath(printpen, .Path)
+                    grfx.DrawPath(Me.GetPrintPen(.Pen, PrintDocument.PrintInColor), .Path)
                 End If
             End With
         Next
@@ -2524,7 +2522,7 @@ Friend NotInheritable Class ABGraphControl
         'We need to draw the arrow.
         If My.Settings.DefaultLineArrowSize <= 0 Then Exit Sub
 
-        If My.Settings.DefaultLineStartArrowStyle <> 0 Then
+        If My.Settings.DefaultLineStartArrowStyle <> ABArrowBase.ArrowStyle.None Then
             ' Arrow sizes from settings are in plot units. Multiplying by _ScaleFactor gives the
             ' pixel size the finished line will show.
             Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLineStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
@@ -2540,7 +2538,7 @@ Friend NotInheritable Class ABGraphControl
 
         End If
 
-        If My.Settings.DefaultLineEndArrowStyle <> 0 Then
+        If My.Settings.DefaultLineEndArrowStyle <> ABArrowBase.ArrowStyle.None Then
             Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLineEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLineArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLineEndArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
@@ -2620,7 +2618,7 @@ Friend NotInheritable Class ABGraphControl
         'We need to draw the arrow.
         If My.Settings.DefaultLeaderArrowSize <= 0 Then Exit Sub
 
-        If My.Settings.DefaultLeaderStartArrowStyle <> 0 Then
+        If My.Settings.DefaultLeaderStartArrowStyle <> ABArrowBase.ArrowStyle.None Then
             ' Arrow sizes are plot units, scaled to pixels as for the line preview.
             Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(start_pt, end_pt, CType(My.Settings.DefaultLeaderStartArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLeaderStartArrowStyle
@@ -2634,7 +2632,7 @@ Friend NotInheritable Class ABGraphControl
             End Using
         End If
 
-        If My.Settings.DefaultLeaderEndArrowStyle <> 0 Then
+        If My.Settings.DefaultLeaderEndArrowStyle <> ABArrowBase.ArrowStyle.None Then
             Using gPth As GraphicsPath = ABArrowBase.GetArrowGraphicPath(end_pt, start_pt, CType(My.Settings.DefaultLeaderEndArrowStyle, ABArrowBase.ArrowStyle), My.Settings.DefaultLeaderArrowSize * Me._ScaleFactor)
                 Select Case My.Settings.DefaultLeaderEndArrowStyle
                     Case ABArrowBase.ArrowStyle.ClosedBlank, ABArrowBase.ArrowStyle.DotBlank
@@ -3009,9 +3007,7 @@ Friend NotInheritable Class ABGraphControl
         maxY += Inflate
 
         'create a screenbox return value
-        Dim ScreenBox As RectangleF = New RectangleF(minX, minY, maxX - minX, maxY - minY)
-
-        Return ScreenBox
+        Return New RectangleF(minX, minY, maxX - minX, maxY - minY)
 
     End Function
 
