@@ -578,16 +578,16 @@ Friend NotInheritable Class ABGrid
         If IsValid Then
             Dim x As Single
             Dim y As Single
-            Dim Width As Single
-            Dim Height As Single
+            Dim MaxX As Single
+            Dim MaxY As Single
 
             x = Math.Min(Math.Min(Math.Min(_Point1.PlotX, _Point2.PlotX), _Point3.PlotX), _Point4.PlotX)
             y = Math.Min(Math.Min(Math.Min(_Point1.PlotY, _Point2.PlotY), _Point3.PlotY), _Point4.PlotY)
 
-            Width = Math.Max(Math.Max(Math.Max(_Point1.PlotX, _Point2.PlotX), _Point3.PlotX), _Point4.PlotX)
-            Height = Math.Max(Math.Max(Math.Max(_Point1.PlotY, _Point2.PlotY), _Point3.PlotY), _Point4.PlotY)
+            MaxX = Math.Max(Math.Max(Math.Max(_Point1.PlotX, _Point2.PlotX), _Point3.PlotX), _Point4.PlotX)
+            MaxY = Math.Max(Math.Max(Math.Max(_Point1.PlotY, _Point2.PlotY), _Point3.PlotY), _Point4.PlotY)
 
-            Return New RectangleF(x, y, Width - x, Height - y)
+            Return New RectangleF(x, y, MaxX - x, MaxY - y)
         End If
 
         Return RectangleF.Empty

@@ -529,7 +529,7 @@ Partial Friend NotInheritable Class ABPrintDocument
 
         Dim SeriesName As String = Nothing
         Dim SeriesNamesLine As String = Nothing
-        Dim xLineStart As Single
+        Dim yLineStart As Single
         ' On a first page the list always begins with a name and a header line, so the first
         ' point is at index 2. The list must not be empty, which is why BeginPrint marks an
         ' empty list as already printed.
@@ -584,7 +584,7 @@ Partial Friend NotInheritable Class ABPrintDocument
 
             If (TypeOf PointList(_LineIndex) Is String) Then
                 ' Print prior lines before the next series gets printed.
-                PrintTableLines(grfx, xColumn, w2, xLineStart, yRow, RowHeight)
+                PrintTableLines(grfx, xColumn, w2, yLineStart, yRow, RowHeight)
 
                 ' We have hit a new series.  Retrieve the name and prompts.
                 SeriesName = PointList(_LineIndex)
@@ -654,7 +654,7 @@ Partial Friend NotInheritable Class ABPrintDocument
                 PrintSecondColumnHeaderNames = False
 
                 ' Save our current position for table lines that get drawn out later.
-                xLineStart = yRow
+                yLineStart = yRow
 
             ElseIf PrintSecondColumnHeaderNames Then
                 ' Printing the second line naming operation when starting mid series.
@@ -671,7 +671,7 @@ Partial Friend NotInheritable Class ABPrintDocument
                 PrintSecondColumnHeaderNames = False
 
                 ' Save our current position for table lines that get drawn out later.
-                xLineStart = yRow
+                yLineStart = yRow
             End If
 
             ' Retrieve the point and determine the formatted string.
@@ -733,7 +733,7 @@ Partial Friend NotInheritable Class ABPrintDocument
                 ' No. Move to columns being printed.
 
                 ' Print table lines out before new column starts.
-                PrintTableLines(grfx, xColumn, w2, xLineStart, yRow, RowHeight)
+                PrintTableLines(grfx, xColumn, w2, yLineStart, yRow, RowHeight)
 
                 ' Mark that the column names need to be printed at the top of the new column.
                 PrintSecondColumnHeaderNames = True
@@ -754,7 +754,7 @@ Partial Friend NotInheritable Class ABPrintDocument
         Loop ' while _LineIndex <= Ending
 
         ' Before exiting, print the last set of grid lines.
-        PrintTableLines(grfx, xColumn, w2, xLineStart, yRow, RowHeight)
+        PrintTableLines(grfx, xColumn, w2, yLineStart, yRow, RowHeight)
 
         ' True means entries remain, and printing of this list must go on to another page
         ' starting at _LineIndex.
