@@ -14,10 +14,10 @@ Friend NotInheritable Class ABCircle
     ''' Quadrant points lie in plot coordinates: 1 at +X, 2 at +Y, 3 at −X and 4 at −Y from the
     ''' centre.
     ''' </summary>
-    Private _QuarantPoint1 As ABPoint
-    Private _QuarantPoint2 As ABPoint
-    Private _QuarantPoint3 As ABPoint
-    Private _QuarantPoint4 As ABPoint
+    Private _QuadrantPoint1 As ABPoint
+    Private _QuadrantPoint2 As ABPoint
+    Private _QuadrantPoint3 As ABPoint
+    Private _QuadrantPoint4 As ABPoint
     ''' <summary>
     ''' GetDragPoint sets this and SetDragPointTo reads it, so each drag must call them in that
     ''' order.
@@ -40,7 +40,7 @@ Friend NotInheritable Class ABCircle
         _Thickness = Thickness
         ' This must run after both points are stored. If either point is Nothing the quadrant
         ' points stay Nothing, and every handle check skips them.
-        CalculateQuarantPoints()
+        CalculateQuadrantPoints()
     End Sub
 
 #End Region 'Constructors
@@ -50,8 +50,7 @@ Friend NotInheritable Class ABCircle
     Private Function GetLayoutRadius() As Single
         ' Measured between screen coordinates, so the result is in pixels and only meaningful
         ' after CalculateScreenCoordinates. Radius is the value used against plot coordinates.
-        Dim Radius As Single = CSng(ABGraphControl.GetDistance(_RadiusPoint.ScreenCoordinates, _CenterPoint.ScreenCoordinates))
-        Return Radius
+        Return CSng(ABGraphControl.GetDistance(_RadiusPoint.ScreenCoordinates, _CenterPoint.ScreenCoordinates))
     End Function
 
     Private Function GetLayoutRect() As RectangleF
@@ -59,34 +58,33 @@ Friend NotInheritable Class ABCircle
         Dim Height As Single = Radius * 2
         Dim Width As Single = Height
         ' For example, centre (100, 80) with a layout radius of 30 gives (70, 50, 60, 60).
-        Dim LayoutRect As New RectangleF(_CenterPoint.ScreenCoordinates.X - Radius, _CenterPoint.ScreenCoordinates.Y - Radius, Width, Height)
-        Return LayoutRect
+        Return New RectangleF(_CenterPoint.ScreenCoordinates.X - Radius, _CenterPoint.ScreenCoordinates.Y - Radius, Width, Height)
     End Function
 
-    Private Sub CalculateQuarantPoints()
+    Private Sub CalculateQuadrantPoints()
         If _CenterPoint IsNot Nothing AndAlso _RadiusPoint IsNot Nothing Then
             Dim Radius As Single
-            Dim CenterXPix As Single
-            Dim CenterYPix As Single
+            Dim CenterX As Single
+            Dim CenterY As Single
 
             Radius = Me.Radius
-            CenterXPix = _CenterPoint.PlotX
-            CenterYPix = _CenterPoint.PlotY
+            CenterX = _CenterPoint.PlotX
+            CenterY = _CenterPoint.PlotY
 
             ' Each point is created once and then moved in place, so a point returned by
             ' GetDragPoint or GetSnapPoint stays the same object across recalculation.
-            If _QuarantPoint1 Is Nothing Then _QuarantPoint1 = New ABPoint(_CenterPoint.Series)
-            If _QuarantPoint2 Is Nothing Then _QuarantPoint2 = New ABPoint(_CenterPoint.Series)
-            If _QuarantPoint3 Is Nothing Then _QuarantPoint3 = New ABPoint(_CenterPoint.Series)
-            If _QuarantPoint4 Is Nothing Then _QuarantPoint4 = New ABPoint(_CenterPoint.Series)
+            If _QuadrantPoint1 Is Nothing Then _QuadrantPoint1 = New ABPoint(_CenterPoint.Series)
+            If _QuadrantPoint2 Is Nothing Then _QuadrantPoint2 = New ABPoint(_CenterPoint.Series)
+            If _QuadrantPoint3 Is Nothing Then _QuadrantPoint3 = New ABPoint(_CenterPoint.Series)
+            If _QuadrantPoint4 Is Nothing Then _QuadrantPoint4 = New ABPoint(_CenterPoint.Series)
 
             ' For example, centre (10, 20) and radius 5 give (15, 20), (10, 25), (5, 20) and
             ' (10, 15). Only plot coordinates change here; screen positions follow on the next
             ' CalculateScreenCoordinates.
-            _QuarantPoint1.SetPlotCoordinate(New PointF(CenterXPix + Radius, CenterYPix))
-            _QuarantPoint2.SetPlotCoordinate(New PointF(CenterXPix, CenterYPix + Radius))
-            _QuarantPoint3.SetPlotCoordinate(New PointF(CenterXPix - Radius, CenterYPix))
-            _QuarantPoint4.SetPlotCoordinate(New PointF(CenterXPix, CenterYPix - Radius))
+            _QuadrantPoint1.SetPlotCoordinate(New PointF(CenterX + Radius, CenterY))
+            _QuadrantPoint2.SetPlotCoordinate(New PointF(CenterX, CenterY + Radius))
+            _QuadrantPoint3.SetPlotCoordinate(New PointF(CenterX - Radius, CenterY))
+            _QuadrantPoint4.SetPlotCoordinate(New PointF(CenterX, CenterY - Radius))
         End If
     End Sub
 
@@ -108,8 +106,7 @@ Friend NotInheritable Class ABCircle
 
     Public ReadOnly Property Radius() As Single
         Get
-            Dim R As Single = CSng(CenterPoint.GetDistanceTo(RadiusPoint))
-            Return R
+            Return CSng(CenterPoint.GetDistanceTo(RadiusPoint))
         End Get
     End Property
 
@@ -157,10 +154,10 @@ Friend NotInheritable Class ABCircle
         If _CenterPoint IsNot Nothing Then _CenterPoint.CalculateScreenCoordinates(TransformMatrix)
         If _RadiusPoint IsNot Nothing Then _RadiusPoint.CalculateScreenCoordinates(TransformMatrix)
 
-        If _QuarantPoint1 IsNot Nothing Then _QuarantPoint1.CalculateScreenCoordinates(TransformMatrix)
-        If _QuarantPoint2 IsNot Nothing Then _QuarantPoint2.CalculateScreenCoordinates(TransformMatrix)
-        If _QuarantPoint3 IsNot Nothing Then _QuarantPoint3.CalculateScreenCoordinates(TransformMatrix)
-        If _QuarantPoint4 IsNot Nothing Then _QuarantPoint4.CalculateScreenCoordinates(TransformMatrix)
+        If _QuadrantPoint1 IsNot Nothing Then _QuadrantPoint1.CalculateScreenCoordinates(TransformMatrix)
+        If _QuadrantPoint2 IsNot Nothing Then _QuadrantPoint2.CalculateScreenCoordinates(TransformMatrix)
+        If _QuadrantPoint3 IsNot Nothing Then _QuadrantPoint3.CalculateScreenCoordinates(TransformMatrix)
+        If _QuadrantPoint4 IsNot Nothing Then _QuadrantPoint4.CalculateScreenCoordinates(TransformMatrix)
 
     End Sub
 
@@ -170,10 +167,10 @@ Friend NotInheritable Class ABCircle
 
         ' Convention:
         ' 1. Center point
-        ' 2. _QuarantPoint1 
-        ' 3. _QuarantPoint2 
-        ' 4. _QuarantPoint3 
-        ' 5. _QuarantPoint4 
+        ' 2. _QuadrantPoint1 
+        ' 3. _QuadrantPoint2 
+        ' 4. _QuadrantPoint3 
+        ' 5. _QuadrantPoint4 
 
         If _CenterPoint IsNot Nothing AndAlso _CenterPoint.IsScreenCoordinateDefined _
         AndAlso ABGraphControl.GetDistance(_CenterPoint.ScreenCoordinates, Location) <= Tolerance Then
@@ -182,21 +179,21 @@ Friend NotInheritable Class ABCircle
             ' resizes.
             _DragPoint = _CenterPoint
 
-        ElseIf _QuarantPoint1 IsNot Nothing AndAlso _QuarantPoint1.IsScreenCoordinateDefined _
-        AndAlso ABGraphControl.GetDistance(_QuarantPoint1.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = _QuarantPoint1
+        ElseIf _QuadrantPoint1 IsNot Nothing AndAlso _QuadrantPoint1.IsScreenCoordinateDefined _
+        AndAlso ABGraphControl.GetDistance(_QuadrantPoint1.ScreenCoordinates, Location) <= Tolerance Then
+            _DragPoint = _QuadrantPoint1
 
-        ElseIf _QuarantPoint2 IsNot Nothing AndAlso _QuarantPoint2.IsScreenCoordinateDefined _
-        AndAlso ABGraphControl.GetDistance(_QuarantPoint2.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = _QuarantPoint2
+        ElseIf _QuadrantPoint2 IsNot Nothing AndAlso _QuadrantPoint2.IsScreenCoordinateDefined _
+        AndAlso ABGraphControl.GetDistance(_QuadrantPoint2.ScreenCoordinates, Location) <= Tolerance Then
+            _DragPoint = _QuadrantPoint2
 
-        ElseIf _QuarantPoint3 IsNot Nothing AndAlso _QuarantPoint3.IsScreenCoordinateDefined _
-        AndAlso ABGraphControl.GetDistance(_QuarantPoint3.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = _QuarantPoint3
+        ElseIf _QuadrantPoint3 IsNot Nothing AndAlso _QuadrantPoint3.IsScreenCoordinateDefined _
+        AndAlso ABGraphControl.GetDistance(_QuadrantPoint3.ScreenCoordinates, Location) <= Tolerance Then
+            _DragPoint = _QuadrantPoint3
 
-        ElseIf _QuarantPoint4 IsNot Nothing AndAlso _QuarantPoint4.IsScreenCoordinateDefined _
-        AndAlso ABGraphControl.GetDistance(_QuarantPoint4.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = _QuarantPoint4
+        ElseIf _QuadrantPoint4 IsNot Nothing AndAlso _QuadrantPoint4.IsScreenCoordinateDefined _
+        AndAlso ABGraphControl.GetDistance(_QuadrantPoint4.ScreenCoordinates, Location) <= Tolerance Then
+            _DragPoint = _QuadrantPoint4
 
         Else
             ' A miss clears the stored handle, so a following SetDragPointTo does nothing.
@@ -220,14 +217,14 @@ Friend NotInheritable Class ABCircle
                 ' The rim point is put back on the +X side at the old radius, whatever angle
                 ' it had before.
                 _RadiusPoint.SetPlotCoordinate(New PointF(_CenterPoint.PlotX + R, _CenterPoint.PlotY))
-                CalculateQuarantPoints()
+                CalculateQuadrantPoints()
             Else
                 ' A quadrant point is being dragged.  The radius point takes the new position
                 ' and the quadrant points are recalculated from the new radius.
                 _RadiusPoint.CopyFrom(CType(NewPosition, ABPoint))
                 ' The dragged handle is then reset to its compass position on the new circle.
                 ' Only the cursor's distance from the centre takes effect, not its angle.
-                CalculateQuarantPoints()
+                CalculateQuadrantPoints()
             End If
         End If
     End Sub
@@ -266,17 +263,17 @@ Friend NotInheritable Class ABCircle
             End Using
         End If
 
-        If _QuarantPoint1 IsNot Nothing AndAlso _QuarantPoint1.IsScreenCoordinateDefined Then _
-            _QuarantPoint1.DrawActiveState(grfx)
+        If _QuadrantPoint1 IsNot Nothing AndAlso _QuadrantPoint1.IsScreenCoordinateDefined Then _
+            _QuadrantPoint1.DrawActiveState(grfx)
 
-        If _QuarantPoint2 IsNot Nothing AndAlso _QuarantPoint2.IsScreenCoordinateDefined Then _
-            _QuarantPoint2.DrawActiveState(grfx)
+        If _QuadrantPoint2 IsNot Nothing AndAlso _QuadrantPoint2.IsScreenCoordinateDefined Then _
+            _QuadrantPoint2.DrawActiveState(grfx)
 
-        If _QuarantPoint3 IsNot Nothing AndAlso _QuarantPoint3.IsScreenCoordinateDefined Then _
-            _QuarantPoint3.DrawActiveState(grfx)
+        If _QuadrantPoint3 IsNot Nothing AndAlso _QuadrantPoint3.IsScreenCoordinateDefined Then _
+            _QuadrantPoint3.DrawActiveState(grfx)
 
-        If _QuarantPoint4 IsNot Nothing AndAlso _QuarantPoint4.IsScreenCoordinateDefined Then _
-            _QuarantPoint4.DrawActiveState(grfx)
+        If _QuadrantPoint4 IsNot Nothing AndAlso _QuadrantPoint4.IsScreenCoordinateDefined Then _
+            _QuadrantPoint4.DrawActiveState(grfx)
 
     End Sub
 
@@ -318,20 +315,20 @@ Friend NotInheritable Class ABCircle
             Return _CenterPoint
         End If
 
-        If _QuarantPoint1 IsNot Nothing AndAlso _QuarantPoint1.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuarantPoint1.ScreenCoordinates) Then
-            Return _QuarantPoint1
+        If _QuadrantPoint1 IsNot Nothing AndAlso _QuadrantPoint1.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuadrantPoint1.ScreenCoordinates) Then
+            Return _QuadrantPoint1
         End If
 
-        If _QuarantPoint2 IsNot Nothing AndAlso _QuarantPoint2.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuarantPoint2.ScreenCoordinates) Then
-            Return _QuarantPoint2
+        If _QuadrantPoint2 IsNot Nothing AndAlso _QuadrantPoint2.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuadrantPoint2.ScreenCoordinates) Then
+            Return _QuadrantPoint2
         End If
 
-        If _QuarantPoint3 IsNot Nothing AndAlso _QuarantPoint3.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuarantPoint3.ScreenCoordinates) Then
-            Return _QuarantPoint3
+        If _QuadrantPoint3 IsNot Nothing AndAlso _QuadrantPoint3.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuadrantPoint3.ScreenCoordinates) Then
+            Return _QuadrantPoint3
         End If
 
-        If _QuarantPoint4 IsNot Nothing AndAlso _QuarantPoint4.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuarantPoint4.ScreenCoordinates) Then
-            Return _QuarantPoint4
+        If _QuadrantPoint4 IsNot Nothing AndAlso _QuadrantPoint4.IsScreenCoordinateDefined AndAlso SnapArea.Contains(_QuadrantPoint4.ScreenCoordinates) Then
+            Return _QuadrantPoint4
         End If
 
         Return Nothing
@@ -345,8 +342,7 @@ Friend NotInheritable Class ABCircle
             Dim Width As Single = Height
             ' Unlike GetLayoutRect this is in plot coordinates. An invalid circle returns
             ' RectangleF.Empty.
-            Dim BoundingBox As New RectangleF(_CenterPoint.PlotX - Radius, _CenterPoint.PlotY - Radius, Width, Height)
-            Return BoundingBox
+            Return New RectangleF(_CenterPoint.PlotX - Radius, _CenterPoint.PlotY - Radius, Width, Height)
         End If
         Return RectangleF.Empty
     End Function

@@ -252,7 +252,7 @@ Friend NotInheritable Class ABDocument
         _Perimeter = CDbl(PerimeterNode.Attributes("Value").Value)
         _PerimeterOverride = CBool(PerimeterNode.Attributes("Override").Value)
 
-        Dim SeriesCount As Integer
+        Dim SeriesIndex As Integer
         Dim SeriesName As String
 
         'No need to do special checking here for legacy files as the older points without labels are no longer being loaded
@@ -271,19 +271,19 @@ Friend NotInheritable Class ABDocument
             SeriesName = SeriesNode.Attributes("Name").Value
             Select Case SeriesName
                 Case "Shallow Break"
-                    ' SeriesCount 0 skips the point loop below. Only the first and last child of
+                    ' SeriesIndex 0 skips the point loop below. Only the first and last child of
                     ' the node are read as points.
-                    SeriesCount = 0
+                    SeriesIndex = 0
                     ' Shallow Break supplies fixed points 0 and 1.
                     LoadPoint(SeriesNode.FirstChild, _PrimaryPlot.Series(0).Item(0))
                     LoadPoint(SeriesNode.LastChild, _PrimaryPlot.Series(0).Item(1))
                 Case "Hopper Break"
-                    SeriesCount = 0
+                    SeriesIndex = 0
                     ' Hopper Break supplies fixed points 2 and 3.
                     LoadPoint(SeriesNode.FirstChild, _PrimaryPlot.Series(0).Item(2))
                     LoadPoint(SeriesNode.LastChild, _PrimaryPlot.Series(0).Item(3))
                 Case "Data Points"
-                    SeriesCount = 1
+                    SeriesIndex = 1
                     ' In version 1 the label switch was stored on this series instead of on
                     ' GraphInformation.
                     _DrawLabels = CBool(SeriesNode.Attributes("DrawLabels").Value)
@@ -298,29 +298,29 @@ Friend NotInheritable Class ABDocument
                     _PrimaryPlot.Series.Add(OldBreakSeries) 'Add a new series to the list
                     ' This is the index of the series just added; the point loop and the property
                     ' lines below use it.
-                    SeriesCount = _PrimaryPlot.Series.Count - 1
+                    SeriesIndex = _PrimaryPlot.Series.Count - 1
             End Select
 
             'Load up the series points
-            If SeriesCount >= 1 Then 'No points for Ain & Bin Series
+            If SeriesIndex >= 1 Then 'No points for Ain & Bin Series
                 ' Series 0 is the break series, and its fixed points were already set above.
-                With _PrimaryPlot.Series(SeriesCount)
+                With _PrimaryPlot.Series(SeriesIndex)
                     For Each PointNode In SeriesNode.SelectNodes("Point")
-                        .Add(LoadPoint(PointNode, New ABPoint(_PrimaryPlot.Series(SeriesCount), PointNode.Attributes("Label").Value)))
+                        .Add(LoadPoint(PointNode, New ABPoint(_PrimaryPlot.Series(SeriesIndex), PointNode.Attributes("Label").Value)))
                     Next
                 End With
             End If
 
             'Load up the series info
-            _PrimaryPlot.Series(SeriesCount).Prefix = SeriesNode.Attributes("Prefix").Value
+            _PrimaryPlot.Series(SeriesIndex).Prefix = SeriesNode.Attributes("Prefix").Value
             ' This property block also runs for both break nodes. Both write to series 0, so the
             ' values from the later break node are the ones kept.
-            _PrimaryPlot.Series(SeriesCount).StartNumber = CInt(SeriesNode.Attributes("StartNumber").Value)
-            _PrimaryPlot.Series(SeriesCount).Closed = CBool(SeriesNode.Attributes("Closed").Value)
-            _PrimaryPlot.Series(SeriesCount).DrawLines = CBool(SeriesNode.Attributes("DrawLines").Value)
-            _PrimaryPlot.Series(SeriesCount).SeriesLayer = SeriesNode.Attributes("Layer").Value
-            _PrimaryPlot.Series(SeriesCount).SeriesColor = Color.FromName(SeriesNode.Attributes("SeriesColor").Value)
-            _PrimaryPlot.Series(SeriesCount).LabelColor = Color.FromName(SeriesNode.Attributes("LabelColor").Value)
+            _PrimaryPlot.Series(SeriesIndex).StartNumber = CInt(SeriesNode.Attributes("StartNumber").Value)
+            _PrimaryPlot.Series(SeriesIndex).Closed = CBool(SeriesNode.Attributes("Closed").Value)
+            _PrimaryPlot.Series(SeriesIndex).DrawLines = CBool(SeriesNode.Attributes("DrawLines").Value)
+            _PrimaryPlot.Series(SeriesIndex).SeriesLayer = SeriesNode.Attributes("Layer").Value
+            _PrimaryPlot.Series(SeriesIndex).SeriesColor = Color.FromName(SeriesNode.Attributes("SeriesColor").Value)
+            _PrimaryPlot.Series(SeriesIndex).LabelColor = Color.FromName(SeriesNode.Attributes("LabelColor").Value)
         Next
 
         'Load the Dimension points
@@ -528,11 +528,11 @@ Friend NotInheritable Class ABDocument
                                 .Prefix = NewPrefixAttribute.Value
                             End If
 
-                            Dim SeriesAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
-                            If SeriesAttribute Is Nothing Then
+                            Dim LayerAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
+                            If LayerAttribute Is Nothing Then
                                 .SeriesLayer = "PLOT"
                             Else
-                                .SeriesLayer = SeriesAttribute.Value
+                                .SeriesLayer = LayerAttribute.Value
                             End If
 
                             Dim PoolSeriesAttribute As XmlAttribute = SeriesNode.Attributes("PoolSeries")
@@ -691,11 +691,11 @@ Friend NotInheritable Class ABDocument
                                 .Prefix = PrefixAttribute.Value
                             End If
 
-                            Dim SeriesAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
-                            If SeriesAttribute Is Nothing Then
+                            Dim LayerAttribute As XmlAttribute = SeriesNode.Attributes("Layer")
+                            If LayerAttribute Is Nothing Then
                                 .SeriesLayer = "PLOT"
                             Else
-                                .SeriesLayer = SeriesAttribute.Value
+                                .SeriesLayer = LayerAttribute.Value
                             End If
 
                             Dim PoolSeriesAttribute As XmlAttribute = SeriesNode.Attributes("PoolSeries")
@@ -1076,8 +1076,7 @@ Friend NotInheritable Class ABDocument
                 Dim StartPoint As ABPoint = GetDrawingObjectPoint2(StartPointNode)
                 Dim EndPoint As ABPoint = GetDrawingObjectPoint2(EndPointNode)
                 Dim TextPoint As ABPoint = GetDrawingObjectPoint2(TextPointNode)
-                Dim NewLeader As New ABLeader(StartPoint, EndPoint, TextPoint, LeaderText, TextFont, TextColor, BorderColor, BackColor, StartArrowStyle, EndArrowStyle, ArrowSize, LineColor, LineStyle, LineThickness)
-                _DrawingObjectList.Add(NewLeader)
+                _DrawingObjectList.Add(New ABLeader(StartPoint, EndPoint, TextPoint, LeaderText, TextFont, TextColor, BorderColor, BackColor, StartArrowStyle, EndArrowStyle, ArrowSize, LineColor, LineStyle, LineThickness))
             End If
         End With
     End Sub
@@ -1105,8 +1104,7 @@ Friend NotInheritable Class ABDocument
 
                 'Create the object
                 Dim TextLocation As ABPoint = GetDrawingObjectPoint2(TextPointNode)
-                Dim NewText As New ABText(TextLocation, Text, TextFont, TextColor, BorderColor, BackColor)
-                _DrawingObjectList.Add(NewText)
+                _DrawingObjectList.Add(New ABText(TextLocation, Text, TextFont, TextColor, BorderColor, BackColor))
             End If
         End With
     End Sub

@@ -485,9 +485,7 @@ Friend Class ABPerimeterDimension
         End If
 
         ' The box is in plot coordinates, a fixed 20 by 5, with its corner at the text point.
-        Dim BoundingBox As New RectangleF(_TextPoint.PlotX, _TextPoint.PlotY, 20, 5)
-
-        Return BoundingBox
+        Return New RectangleF(_TextPoint.PlotX, _TextPoint.PlotY, 20, 5)
     End Function
 
     ''' <summary>

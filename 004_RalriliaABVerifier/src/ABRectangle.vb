@@ -205,16 +205,16 @@ Friend NotInheritable Class ABRectangle
            ABGraphControl.GetDistance(_Point1.ScreenCoordinates, Location) <= Tolerance Then
             ' Vertices are tested in order 1 to 4 with a circular tolerance, so overlapping
             ' vertices resolve to the lowest number.
-            _DragPoint = CType(_Point1, ABPoint)
+            _DragPoint = _Point1
         ElseIf _Point2 IsNot Nothing AndAlso _Point2.IsScreenCoordinateDefined = True AndAlso _
                ABGraphControl.GetDistance(_Point2.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = CType(_Point2, ABPoint)
+            _DragPoint = _Point2
         ElseIf _Point3 IsNot Nothing AndAlso _Point3.IsScreenCoordinateDefined = True AndAlso _
                ABGraphControl.GetDistance(_Point3.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = CType(_Point3, ABPoint)
+            _DragPoint = _Point3
         ElseIf _Point4 IsNot Nothing AndAlso _Point4.IsScreenCoordinateDefined = True AndAlso _
                ABGraphControl.GetDistance(_Point4.ScreenCoordinates, Location) <= Tolerance Then
-            _DragPoint = CType(_Point4, ABPoint)
+            _DragPoint = _Point4
         ElseIf _InvertTransformMatrix IsNot Nothing AndAlso _
                _Point1.IsScreenCoordinateDefined AndAlso _Point2.IsScreenCoordinateDefined AndAlso _
                     _Point3.IsScreenCoordinateDefined AndAlso _Point4.IsScreenCoordinateDefined AndAlso _
@@ -249,11 +249,11 @@ Friend NotInheritable Class ABRectangle
                 Dim Casted As ABPoint = CType(NewPosition, ABPoint)
 
                 ' Offset points by the distance between the mouse and the drag point
-                Dim NewPosX As Single = Casted.ScreenCoordinates.X - _DragPoint.ScreenCoordinates.X
-                Dim NewPosY As Single = Casted.ScreenCoordinates.Y - _DragPoint.ScreenCoordinates.Y
+                Dim OffsetX As Single = Casted.ScreenCoordinates.X - _DragPoint.ScreenCoordinates.X
+                Dim OffsetY As Single = Casted.ScreenCoordinates.Y - _DragPoint.ScreenCoordinates.Y
                 ' Example: drag point at screen (100, 50) and new position (110, 45) give an
                 ' offset of (10, -5), which is applied to every vertex.
-                Dim Offset As New Drawing.SizeF(NewPosX, NewPosY)
+                Dim Offset As New Drawing.SizeF(OffsetX, OffsetY)
 
                 ' Offset points and calculate plot coordinates
                 _Point1.SetPlotCoordinate(Tools.GetTransformPoint(PointF.Add(_Point1.ScreenCoordinates, Offset), _InvertTransformMatrix))
@@ -375,13 +375,13 @@ Friend NotInheritable Class ABRectangle
             Return _Point1
         ElseIf _Point2 IsNot Nothing AndAlso _Point2.IsScreenCoordinateDefined = True AndAlso _
                SnapArea.Contains(_Point2.ScreenCoordinates) = True Then
-            Return CType(_Point2, ABPoint)
+            Return _Point2
         ElseIf _Point3 IsNot Nothing AndAlso _Point3.IsScreenCoordinateDefined = True AndAlso _
                SnapArea.Contains(_Point3.ScreenCoordinates) = True Then
-            Return CType(_Point3, ABPoint)
+            Return _Point3
         ElseIf _Point4 IsNot Nothing AndAlso _Point4.IsScreenCoordinateDefined = True AndAlso _
                SnapArea.Contains(_Point4.ScreenCoordinates) = True Then
-            Return CType(_Point4, ABPoint)
+            Return _Point4
         End If
         Return Nothing
     End Function

@@ -203,9 +203,7 @@ Friend MustInherit Class ABArrowBase
                 matrix.RotateAt(45, StartPoint)
                 matrix.TransformPoints(pts)
                 matrix.Dispose()
-                Dim pt1 As PointF = pts(0)
-                Dim pt2 As PointF = pts(1)
-                path.AddLine(pt1, pt2)
+                path.AddLine(pts(0), pts(1))
             Case ArrowStyle.DotFilled, ArrowStyle.DotBlank
                 ' Dots are centred on the tip with diameter ArrowSize; the direction point is
                 ' not used.
@@ -255,9 +253,7 @@ Friend MustInherit Class ABArrowBase
                 matrix.RotateAt(45, StartPoint)
                 matrix.TransformPoints(pts)
                 matrix.Dispose()
-                Dim pt1 As PointF = pts(0)
-                Dim pt2 As PointF = pts(1)
-                path.AddLine(pt1, pt2)
+                path.AddLine(pts(0), pts(1))
             Case ArrowStyle.DotFilled, ArrowStyle.DotBlank
                 path.AddEllipse(ArrowPoint.X - (ArrowSize / 2S), ArrowPoint.Y - (ArrowSize / 2S), ArrowSize, ArrowSize)
         End Select
