@@ -223,11 +223,11 @@ Partial Friend NotInheritable Class frmABVerifier
         End If
     End Sub
 
-    Private Sub cboCustomerss_DropDown(ByVal sender As Object, ByVal e As EventArgs) Handles cboCustomers.DropDown
+    Private Sub cboCustomers_DropDown(ByVal sender As Object, ByVal e As EventArgs) Handles cboCustomers.DropDown
         cboCustomers.Visible = True
     End Sub
 
-    Private Sub cboCustomerss_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles cboCustomers.DropDownClosed
+    Private Sub cboCustomers_DropDownClosed(ByVal sender As Object, ByVal e As EventArgs) Handles cboCustomers.DropDownClosed
         cboCustomers.Visible = False
     End Sub
 

@@ -90,7 +90,7 @@ Friend NotInheritable Class frmProperties
 
     End Sub
 
-    Private Sub frmTextEdit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmProperties_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         'Free up the Cached Fonts
         For Each Font As Font In cboTextFont.Items
