@@ -52,7 +52,7 @@ Module Main
 
                 For Each p As Process In ps
                     If (p.Id <> curProc.Id) Then
-                        NativeMethods.SendMessage(p.MainWindowHandle, 74UI, IntPtr.Zero, My.Application.CommandLineArgs(0))
+                        NativeMethods.SendMessage(p.MainWindowHandle, CUInt(NativeMethods.WM_COPYDATA), IntPtr.Zero, My.Application.CommandLineArgs(0))
                         Return
                     End If
                 Next

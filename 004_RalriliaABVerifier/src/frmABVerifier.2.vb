@@ -137,7 +137,7 @@ Partial Friend NotInheritable Class frmABVerifier
             txtABDistance1.Value = .PrimaryPlot.StakeDistance
             txtABDistance2.Value = .PrimaryPlot.StakeDistance * 2.54
             txtXYDistance1.Value = .SecondaryPlot.StakeDistance
-            txtXYDistance2.Value = CType(.SecondaryPlot.StakeDistance * 2.54, Double)
+            txtXYDistance2.Value = .SecondaryPlot.StakeDistance * 2.54
             txtXA1.Value = .SecondaryPlot.XA
             txtXA2.Value = .SecondaryPlot.XA * 2.54
             txtXB1.Value = .SecondaryPlot.XB

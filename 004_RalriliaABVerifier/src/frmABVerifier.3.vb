@@ -294,10 +294,9 @@ Partial Friend NotInheritable Class frmABVerifier
     Private Sub txtNotes_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtNotes.MouseDoubleClick
         Try
             Dim NotesForm As New frmNotes(txtNotes.Text)
-            Dim ShowResult As DialogResult = NotesForm.ShowDialog(Me)
             ' Cancel, or unchanged text, leaves the document's dirty state as it was. The
             ' comparison is case-sensitive.
-            If ShowResult = Windows.Forms.DialogResult.OK AndAlso String.Compare(txtNotes.Text, NotesForm.Notes) <> 0 Then
+            If NotesForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK AndAlso String.Compare(txtNotes.Text, NotesForm.Notes) <> 0 Then
                 txtNotes.Text = NotesForm.Notes
                 Document.SetDocumentDirty(False)
                 _PushDataRequired = True
@@ -617,7 +616,7 @@ Partial Friend NotInheritable Class frmABVerifier
                 ' less is rejected.
                 Dim lengthYB As Double = ((r ^ 2) + (c ^ 2) - (2 * r * c * alpha))
                 If lengthYB > 0 Then
-                    txtYB1.Value = CType(Math.Sqrt(lengthYB), Double)
+                    txtYB1.Value = Math.Sqrt(lengthYB)
                     txtYB2.Value = txtYB1.Value * 2.54
                     ' YB is stored before CalculatePointY runs, because that function reads it
                     ' from the document.
@@ -737,8 +736,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     .StartNumber = 1
                 End With
                 Dim SeriesForm As New frmSeriesInfo(NewSeries)
-                Dim SeriesResult As DialogResult = SeriesForm.ShowDialog(Me)
-                If SeriesResult = Windows.Forms.DialogResult.OK Then
+                If SeriesForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     ActivePlot.Series.Add(NewSeries)
                     AddSeriesTabPage(CType(sender, TabControl), NewSeries)
                     MyDocument.SetDocumentDirty(False)

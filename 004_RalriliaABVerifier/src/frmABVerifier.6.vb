@@ -348,12 +348,10 @@ Partial Friend NotInheritable Class frmABVerifier
     End Sub
 
     Private Sub ShowPrintWindow(ByVal f As frmPrint)
-        Dim d As DialogResult = f.ShowDialog(Me)
-
         ' Retry means the user chose to pick the print area on the graph. Menus, toolbar and tabs
         ' are disabled so only the graph stays usable. The owner must be a frmMain for these
         ' casts.
-        If d = Windows.Forms.DialogResult.Retry Then
+        If f.ShowDialog(Me) = Windows.Forms.DialogResult.Retry Then
             CType(Me.MdiParent, frmMain).MenuStrip.Enabled = False
             CType(Me.MdiParent, frmMain).ToolStrip.Enabled = False
             Me.MainTabControl.Enabled = False

@@ -745,11 +745,9 @@ Friend NotInheritable Class frmMain
             End If
             Dim frmPref As frmPreferences = New frmPreferences(docCurrent)
 
-            Dim dlgResult As DialogResult = frmPref.ShowDialog(Me)
-
             ' Every open plot is redrawn, not just the active one, because preferences apply to
             ' all of them.
-            If dlgResult = DialogResult.OK AndAlso frmPref.RedrawRequired Then
+            If frmPref.ShowDialog(Me) = DialogResult.OK AndAlso frmPref.RedrawRequired Then
                 Dim childForm As frmABVerifier
                 For Each childForm In Me.MdiChildren
                     childForm.RedrawPlot()
@@ -906,9 +904,7 @@ Friend NotInheritable Class frmMain
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        Const WM_COPYDATA As Integer = 74
-
-        If m.Msg = WM_COPYDATA Then
+        If m.Msg = NativeMethods.WM_COPYDATA Then
             Dim strParam As String
             Dim CopyData As NativeMethods.CopyData = CType(m.GetLParam(GetType(NativeMethods.CopyData)), NativeMethods.CopyData)
             ' cbData is a byte count and PtrToStringAuto wants a character count, so it is divided

@@ -62,9 +62,7 @@ Partial Friend NotInheritable Class frmPrint
 
 				' The structure is read before the Finally frees the buffer, because the string
 				' fields point into that buffer.
-				Dim pinfoResult As PRINTER_INFO = _
-				   DirectCast(Marshal.PtrToStructure(AddrOfMemoryAllocated, GetType(PRINTER_INFO)), PRINTER_INFO)
-				Return pinfoResult
+				Return DirectCast(Marshal.PtrToStructure(AddrOfMemoryAllocated, GetType(PRINTER_INFO)), PRINTER_INFO)
 
 			Finally
 
@@ -252,8 +250,6 @@ Partial Friend NotInheritable Class frmPrint
 	End Sub
 
 	Private Sub lstPrinters_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstPrinters.MouseDoubleClick
-		Dim HitTest As ListViewHitTestInfo = Me.lstPrinters.HitTest(e.Location)
-		Dim listItem As ListViewItem = HitTest.Item
 		' PerformClick has no effect while Print is disabled, so a double-click with no usable
 		' printer does nothing.
 		btnPrint.PerformClick()

@@ -957,19 +957,19 @@ Friend NotInheritable Class frmProperties
                     My.Settings.DefaultDimensionArrowSize = _ArrowEntity.ArrowSize
                     ' Only the start style is saved because a linear dimension keeps its start and
                     ' end styles equal.
-                    My.Settings.DefaultDimensionArrowStyle = CType(_ArrowEntity.StartArrowStyle, ABArrowBase.ArrowStyle)
+                    My.Settings.DefaultDimensionArrowStyle = _ArrowEntity.StartArrowStyle
 
                 ElseIf TypeOf _ArrowEntity Is ABLine Then
 
                     My.Settings.DefaultLineArrowSize = _ArrowEntity.ArrowSize
-                    My.Settings.DefaultLineStartArrowStyle = CType(_ArrowEntity.StartArrowStyle, ABArrowBase.ArrowStyle)
-                    My.Settings.DefaultLineEndArrowStyle = CType(_ArrowEntity.EndArrowStyle, ABArrowBase.ArrowStyle)
+                    My.Settings.DefaultLineStartArrowStyle = _ArrowEntity.StartArrowStyle
+                    My.Settings.DefaultLineEndArrowStyle = _ArrowEntity.EndArrowStyle
 
                 ElseIf TypeOf _ArrowEntity Is ABLeader Then
 
                     My.Settings.DefaultLeaderArrowSize = _ArrowEntity.ArrowSize
-                    My.Settings.DefaultLeaderStartArrowStyle = CType(_ArrowEntity.StartArrowStyle, ABArrowBase.ArrowStyle)
-                    My.Settings.DefaultLeaderEndArrowStyle = CType(_ArrowEntity.EndArrowStyle, ABArrowBase.ArrowStyle)
+                    My.Settings.DefaultLeaderStartArrowStyle = _ArrowEntity.StartArrowStyle
+                    My.Settings.DefaultLeaderEndArrowStyle = _ArrowEntity.EndArrowStyle
 
                 End If
             End If
