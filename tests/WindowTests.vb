@@ -210,6 +210,12 @@ Public Class WindowTests
             NoDialog(Sub() txtCustomer.Text = "C302")
             Invoke(txtCustomer, "OnValidated", EventArgs.Empty)
             Assert.Equal({"BLUE WATER", "3 BAY AVE"}, {txtCustomer.Text, Member(Of TextBox)(plot, "txtAddress").Text})
+            ' The lookup leaves the dealer table free for other threads.
+            Assert.True(Threading.Tasks.Task.Run(Function()
+                                                     Dim free As Boolean = Threading.Monitor.TryEnter(Main.CustomerTable, 0)
+                                                     If free Then Threading.Monitor.Exit(Main.CustomerTable)
+                                                     Return free
+                                                 End Function).Result)
         Finally
             mainForm.Dispose()
         End Try

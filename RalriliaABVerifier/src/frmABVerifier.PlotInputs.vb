@@ -219,6 +219,7 @@ Partial Friend NotInheritable Class frmABVerifier
                     txtContact.Text = Customer.CUS_BillContactName
                     _IsInitialized = True
                 End If
+                Monitor.Exit(Main.CustomerTable)
             End If
         End If
     End Sub
