@@ -59,6 +59,14 @@ Public Class ModelTests
             Dim plot As frmABVerifier = NewPlot(mainForm)
             Dim secondary As ABPlot = SetUpSecondaryPlot(plot)
             Assert.Equal(65.0, secondary.YB, 1)
+            ' A primary stake distance that X can't span (400") clears YB; a good one (120") brings it back.
+            Dim stakeCm As NumberBox = Member(Of NumberBox)(plot, "txtABDistance2")
+            For Each cm As Double In {1016, 304.8}
+                Invoke(stakeCm, "OnKeyPress", New KeyPressEventArgs("0"c))
+                stakeCm.Text = cm.ToString()
+                Invoke(stakeCm, "OnValidating", New CancelEventArgs())
+                Assert.Equal(If(cm > 1000, 0.0, 65.0), secondary.YB, 1)
+            Next
 
             Dim point As ABPoint = EnterPoint(plot, secondary.Series(0), 100, 55)
             Dim beforeFlip As PointF = point.PlotCoordinates

@@ -420,10 +420,10 @@ Partial Friend NotInheritable Class frmABVerifier
                 MyDocument.EndInit(False)
             End Try
 
-            ' The secondary plot is rebuilt only once all its distances are positive, because a
-            ' changed primary stake distance moves X and Y.
+            ' The secondary plot is rebuilt only once all its entered distances are positive,
+            ' because a changed primary stake distance moves X and Y.
             If txtXYDistance1.Value > 0 AndAlso txtXA1.Value > 0 AndAlso txtXB1.Value > 0 _
-            AndAlso txtYA1.Value > 0 AndAlso txtYB1.Value > 0 Then
+            AndAlso txtYA1.Value > 0 Then
                 CalculateYB()
 
                 RecalculateSecondaryPoints(False)
