@@ -68,6 +68,8 @@ Public Class PrintTests
 
             ' Without winspool.drv (Mono) the printer shows without status, no error box.
             Assert.Empty(boxes)
+            ' The printer status is read at Windows' PRINTER_INFO_2 offset: 13 pointers, then 5 Integers.
+            Assert.Equal(13 * IntPtr.Size + 20, Marshal.OffsetOf(GetType(frmPrint.PRINTER_INFO), "Status").ToInt32())
             Assert.True(printEnabled)
             Assert.False(doc.PrintDocument.PrintPlot)
 

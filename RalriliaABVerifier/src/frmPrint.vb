@@ -12,12 +12,12 @@ Partial Friend NotInheritable Class frmPrint
         Public pDriverName As String
         Public pComment As String
         Public pLocation As String
-        Public pDevMode As Integer
+        Public pDevMode As IntPtr
         Public pSepFile As String
         Public pPrintProcessor As String
         Public pDatatype As String
         Public pParameters As String
-        Public pSecurityDescriptor As Integer
+        Public pSecurityDescriptor As IntPtr
         Public Attributes As Integer
         Public Priority As Integer
         Public DefaultPriority As Integer
